@@ -1,0 +1,536 @@
+Imports System.Text.RegularExpressions
+Imports href.Utils
+Imports Microsoft.Win32
+Imports System.IO
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents marginBottomBox As System.Windows.Forms.TextBox
+    Friend WithEvents bottomMarginLabel As System.Windows.Forms.Label
+    Friend WithEvents leftMarginBox As System.Windows.Forms.TextBox
+    Friend WithEvents leftMarginLabel As System.Windows.Forms.Label
+    Friend WithEvents marginTopTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents picPanel As System.Windows.Forms.Panel
+    Friend WithEvents picPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents donatePicture As System.Windows.Forms.PictureBox
+
+    Public Function ReadTextFile(ByVal filename As String) As String
+        Dim readEncoding As System.Text.Encoding
+        Dim reader As StreamReader
+        Dim content As String
+        Dim autoReader As StreamReader
+        Dim autoContent As String
+
+        ' The first entry of this list is AppStrings.TertiaryText, added in frmMain_Load. Any
+        ' other entry is an encoding name from Encoding.GetEncodings and is used directly.
+        ' TertiaryText must not change after load, or this comparison stops matching the list
+        ' entry.
+        If Not GetComboBox7().SelectedItem = AppStrings.TertiaryText Then
+            readEncoding = System.Text.Encoding.GetEncoding(GetComboBox7().SelectedItem)
+            reader = New StreamReader(filename, readEncoding)
+            content = reader.ReadToEnd()
+            reader.Close()
+            Return content
+        End If
+
+        ' Only the automatic path catches errors. On failure the user sees a message and gets
+        ' String.Empty, so callers must treat an empty result as "nothing read".
+        Try
+            autoReader = EncodingTools.OpenTextFile(filename)
+            autoContent = autoReader.ReadToEnd()
+            autoReader.Close()
+            autoReader = Nothing
+            ReadTextFile = autoContent
+        Catch ex As Exception
+            MsgBox(StringDecryptor.GetString(-1194928845), MsgBoxStyle.Critical, StringDecryptor.GetString(-1194929414))
+            ReadTextFile = String.Empty
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns True only when the first class-root key exists. As a side effect it stores the
+    ''' default value of the second key in _fileFormat, and leaves _fileFormat unchanged when that
+    ''' key or value is missing.
+    ''' </summary>
+    Public Function IsWordInstalled() As Boolean
+        Dim classesRoot As RegistryKey = Registry.ClassesRoot
+        Dim wordKey As RegistryKey = classesRoot.OpenSubKey(StringDecryptor.GetString(-1194929434))
+        If wordKey Is Nothing Then
+            IsWordInstalled = False
+        Else
+            IsWordInstalled = True
+            wordKey.Close()
+            Dim versionKey As RegistryKey = classesRoot.OpenSubKey(StringDecryptor.GetString(-1194929441))
+            If versionKey IsNot Nothing AndAlso versionKey.GetValue(String.Empty) IsNot Nothing Then
+                _fileFormat = CStr(versionKey.GetValue(String.Empty))
+            End If
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Each step works on the output of the one before, so reordering the steps changes the result.
+    ''' Some replacement values are search values of later steps and are folded into the common
+    ''' replacement near the end, so they act as intermediate markers. Any exception returns
+    ''' String.Empty, which looks the same as empty input.
+    ''' </summary>
+    Public Function StripHTML(ByVal SourceHTML As String) As String
+        Try
+            Dim result As String = SourceHTML.Replace(StringDecryptor.GetString(-1194929479), StringDecryptor.GetString(-1194927944))
+            result = result.Replace(StringDecryptor.GetString(-1194929503), StringDecryptor.GetString(-1194927944))
+            result = result.Replace(StringDecryptor.GetString(-1194929495), StringDecryptor.GetString(-1194927944))
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929519), StringDecryptor.GetString(-1194927944))
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929506), StringDecryptor.GetString(-1194929546), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929567), StringDecryptor.GetString(-1194929597), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929587), String.Empty, RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929621), StringDecryptor.GetString(-1194929663), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929166), StringDecryptor.GetString(-1194929198), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929214), String.Empty, RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929220), StringDecryptor.GetString(-1194929253), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929275), StringDecryptor.GetString(-1194929306), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929321), String.Empty, RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929357), StringDecryptor.GetString(-1194929495), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929371), StringDecryptor.GetString(-1194929479), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929382), StringDecryptor.GetString(-1194929479), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929393), StringDecryptor.GetString(-1194929952), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929937), StringDecryptor.GetString(-1194929952), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929983), StringDecryptor.GetString(-1194929952), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929996), String.Empty, RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194927944), StringDecryptor.GetString(-1194927944), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930010), StringDecryptor.GetString(-1194930003), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930021), StringDecryptor.GetString(-1194930046), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930038), StringDecryptor.GetString(-1194930063), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930055), StringDecryptor.GetString(-1194930080), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930067), StringDecryptor.GetString(-1194930092), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930046), StringDecryptor.GetString(-1194930046), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930063), StringDecryptor.GetString(-1194930063), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930084), StringDecryptor.GetString(-1194930108), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930126), StringDecryptor.GetString(-1194930118), RegexOptions.IgnoreCase)
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930144), String.Empty, RegexOptions.IgnoreCase)
+            result = result.Replace(StringDecryptor.GetString(-1194930153), StringDecryptor.GetString(-1194929479))
+            result = result.Replace(StringDecryptor.GetString(-1194929503), StringDecryptor.GetString(-1194929479))
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929479), StringDecryptor.GetString(-1194927944))
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194929495), StringDecryptor.GetString(-1194927944))
+            result = Regex.Replace(result, StringDecryptor.GetString(-1194930146), StringDecryptor.GetString(-1194927944))
+            Return result
+        Catch ex As Exception
+            Return String.Empty
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Text that does not start with either prefix is handled only if it is an existing file or
+    ''' directory; otherwise nothing happens. Paths with the checked ending are started directly,
+    ''' and all others are passed as the argument to the program set in FileName. Exceptions are
+    ''' swallowed, so a failed launch is silent.
+    ''' </summary>
+    Public Sub RunProgram(ByVal text As String)
+        Try
+            If Not text.ToLower.StartsWith(StringDecryptor.GetString(-1194930167)) And Not text.ToLower.StartsWith(StringDecryptor.GetString(-1194929674)) Then
+                If File.Exists(text) Or Directory.Exists(text) Then
+                    If Not text.ToLower.EndsWith(StringDecryptor.GetString(-1194929695)) Then
+                        Dim startInfo As New ProcessStartInfo()
+                        startInfo.FileName = StringDecryptor.GetString(-1194929682)
+                        startInfo.Arguments = text
+                        Process.Start(startInfo)
+                    Else
+                        Process.Start(text)
+                    End If
+                End If
+            Else
+                Process.Start(text)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' SaveCurrentEntry runs first so the current entry is part of what WriteSettings stores.
+    ''' </summary>
+    Private Sub frmMain_FormClosing(ByVal sender As System.Object, _
+                               ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        SaveCurrentEntry()
+        BookDataStore.WriteSettings()
+    End Sub
+
+    Private Sub frmMain_Load(ByVal sender As System.Object, _
+ByVal e As System.EventArgs) Handles MyBase.Load
+        txtReport.Text = String.Empty
+
+        Dim counter As Integer
+        Dim intMajor As String
+        intMajor = Mid(My.Application.Info.Version.ToString, 1, My.Application.Info.Version.ToString.Length - 2)
+        Me.Text = Me.Text & "	" & intMajor
+        'intMajor = String suffix for Application Version
+        Dim strCulture As String = System.Globalization.CultureInfo.CurrentCulture.Name
+        ' The German texts must be set before the line-spacing and encoding lists below are
+        ' filled, because those lists add these values.
+        If Mid(strCulture.ToLower, 1, 2) = "de" Then
+            AppStrings.PrimaryText = StringDecryptor.GetString(-1194929722)
+            AppStrings.SecondaryText = StringDecryptor.GetString(-1194929742)
+            AppStrings.TertiaryText = StringDecryptor.GetString(-1194929748)
+        End If
+
+        GetLabel11().Text = AppStrings.QuaternaryText
+
+        ' Settings must be loaded before the tables "font" and "char1" are read further down.
+        BookDataStore.ReadSettings()
+
+        _isTemplateChanged = IsWordInstalled()
+
+        GetCheckBox3().Text = GetCheckBox3().Text & Chr(176)
+        GetCheckBox2().Text = GetCheckBox2().Text & Chr(176)
+
+        'Font Size In List_Box
+        For counter = 6 To 20
+            GetComboBox4().Items.Add(counter)
+        Next
+        For counter = 22 To 32 Step 2
+            GetComboBox4().Items.Add(counter)
+        Next
+        GetComboBox4().SelectedIndex = 4
+
+        ' Font Families In List_Box
+        Dim currentFontFamily As FontFamily
+        For Each currentFontFamily In FontFamily.Families
+            GetComboBox5().Items.Add(currentFontFamily.Name)
+        Next
+        If GetComboBox5().Items.Count > 0 Then
+            For counter = 0 To GetComboBox5().Items.Count - 1
+                ' The comparison is on the lower-cased family name, and the first match wins.
+                If LCase(GetComboBox5().Items.Item(counter)) = StringDecryptor.GetString(-1194929797) Then
+                    GetComboBox5().SelectedIndex = counter
+                    Exit For
+                End If
+            Next counter
+
+            If counter = -1 Then
+                GetComboBox5().SelectedIndex = 0
+            End If
+        End If
+
+        Dim uppercase As Integer
+
+        'Zeilenabstand
+        GetComboBox3().Items.Add("50%")
+        GetComboBox3().Items.Add("75%")
+        GetComboBox3().Items.Add("100%")
+        GetComboBox3().Items.Add("150%")
+        GetComboBox3().Items.Add("200%")
+        GetComboBox3().Items.Add("225%")
+        GetComboBox3().Items.Add("250%")
+        GetComboBox3().Items.Add("275%")
+        GetComboBox3().Items.Add(AppStrings.PrimaryText)
+        GetComboBox3().SelectedIndex = 1
+
+        cboFileType.Items.Add(StringDecryptor.GetString(-1194926698))
+        cboFileType.Items.Add("HTML")
+        cboFileType.Items.Add("TXT")
+
+        'Schriften
+        Dim exists As Boolean
+
+        ' Adds each name from table "font" only once; the inner loop skips names already in the
+        ' list.
+        For counter = 0 To BookDataStore.BookData.Tables("font").Rows.Count - 1
+            exists = False
+            For uppercase = 0 To GetComboBox6().Items.Count - 1
+                If BookDataStore.BookData.Tables("font").Rows(counter).Item("name") = GetComboBox6().Items.Item(uppercase) Then
+                    exists = True
+                    Exit For
+                End If
+            Next uppercase
+            If Not exists Then
+                GetComboBox6().Items.Add(BookDataStore.BookData.Tables("font").Rows(counter).Item("name"))
+            End If
+        Next counter
+
+        ' There is no Exit For, so the last matching entry wins. If nothing matches, SelectedIndex
+        ' stays -1 and falls back to the first entry.
+        For counter = 0 To GetComboBox6().Items.Count - 1
+            If GetComboBox6().Items.Item(counter) = BookDataStore.BookData.Tables("char1").Rows(0).Item("name") Then
+                GetComboBox6().SelectedIndex = counter
+            End If
+        Next counter
+
+        If GetComboBox6().SelectedIndex = -1 Then
+            GetComboBox6().SelectedIndex = 0
+        End If
+
+        ' The automatic entry goes first so that index 0 selects it. The encoding names follow in
+        ' sorted order.
+        GetComboBox7().Items.Add(AppStrings.TertiaryText)
+        'Encodings, Codepages..
+        Dim EncInfo() As System.Text.EncodingInfo = System.Text.Encoding.GetEncodings
+        Dim objAry(EncInfo.Length - 1) As Object
+        For counter = 0 To EncInfo.Length - 1
+            objAry(counter) = (EncInfo(counter).Name)
+        Next counter
+        Array.Sort(objAry)
+        For counter = 0 To EncInfo.Length - 1
+            GetComboBox7().Items.Add(objAry(counter))
+        Next
+        GetComboBox7().SelectedIndex = 0
+
+    End Sub
+
+    Private Sub ReloadPreview(ByVal sender As System.Object, _
+                               ByVal e As System.EventArgs)
+        SaveCurrentEntry()
+        ' While the flag is set, change handlers raised by LoadSelectedEntry return early, so the
+        ' preview is generated once, at the end.
+        _generationInProgress = True
+        LoadSelectedEntry()
+        GenerateEbook(True)
+        _generationInProgress = False
+    End Sub
+
+    Private Sub SaveFiles_Click(ByVal sender As System.Object, _
+                               ByVal e As EventArgs)
+        ' While the wait cursor is shown, a click only sets _isLoaded and does nothing else.
+        If Cursor = Cursors.WaitCursor Then
+            _isLoaded = True
+            Exit Sub
+        End If
+
+        GenerateEbook(False)
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnSettingChanged1(ByVal sender As System.Object, _
+                               ByVal e As EventArgs)
+        ' Skipped while ReloadPreview is loading an entry, so loading does not trigger repeated
+        ' previews.
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnSettingChanged2(ByVal sender As System.Object, _
+                                 ByVal e As EventArgs)
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnSettingChanged3(ByVal sender As System.Object, _
+                                ByVal e As EventArgs)
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnLetterCheckedChanged(ByVal sender As System.Object, _
+                               ByVal e As EventArgs)
+        ' Unchecking the other box raises its handler, which exits on _isConverting, so the
+        ' preview is generated only once. Checking one box clears the other; unchecking a box
+        ' leaves the other unchanged.
+        If _isConverting = True Then
+            Exit Sub
+        End If
+
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+
+        If GetCheckBox3().Checked = True Then
+            _isConverting = True
+            GetCheckBox2().Checked = False
+        End If
+
+        GenerateEbook(True)
+        _isConverting = False
+    End Sub
+
+    Private Sub OnA4CheckedChanged(ByVal sender As System.Object, _
+                               ByVal e As EventArgs)
+        If _isConverting = True Then
+            Exit Sub
+        End If
+
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+        If GetCheckBox2().Checked = True Then
+            _isConverting = True
+            GetCheckBox3().Checked = False
+        End If
+
+        GenerateEbook(True)
+        _isConverting = False
+    End Sub
+    Private Sub OnOpenFileClick(ByVal sender As System.Object, _
+                               ByVal e As EventArgs)
+        Dim OpenFileDialog As New OpenFileDialog()
+        OpenFileDialog.CheckFileExists = True
+
+        ' The .doc and .eml filters are offered only when IsWordInstalled returned True at load.
+        If _isTemplateChanged Then
+            OpenFileDialog.Filter = "Microsoft Word (*.doc)|*.doc|E-Mails|*.eml|RTF|*.rtf|TXT|*.txt|HTML|*.htm; *.html|All Files|*.*"
+        Else
+            OpenFileDialog.Filter = "RTF|*.rtf|TXT|*.txt|HTML|*.htm; *.html|All Files|*.*"
+        End If
+
+        OpenFileDialog.ShowDialog()
+
+        ' FileName stays empty when the dialog is cancelled, so the current document stays loaded.
+        If OpenFileDialog.FileName = String.Empty Then
+            Exit Sub
+        End If
+
+        AppStrings.SavedDocumentText = String.Empty
+
+        _sourcePath = OpenFileDialog.FileName 'Name and Location
+        _coverLoadPending = False
+
+        OpenLoadedBook()
+    End Sub
+
+    Private Sub OpenLoadedBook()
+
+        ' The notice is shown once. The DocMsgView flag is written to settings right away, so
+        ' later .doc files do not show it again.
+        If Strings.Right(_sourcePath, 4).ToLower = ".doc" Then
+            If BookDataStore.BookData.Tables("char1").Rows(0).Item("DocMsgView") = False Then
+                BookDataStore.BookData.Tables("char1").Rows(0).Item("DocMsgView") = True
+                BookDataStore.WriteSettings()
+                MsgBox("Microsoft Message: " & vbCrLf & _
+                   "The data file encoding may not be displayed correctly." & vbCrLf & _
+                   "Complete saving the origin file " & vbCrLf & _
+                   "will reset the display properties for other codepages.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, StringDecryptor.GetString(-1194930699))
+            End If
+        End If
+
+        GetButton1().Enabled = True
+        GetGroupBox4().Enabled = True
+        btnNextSite.Enabled = True
+        GetGroupBox7().Enabled = True
+        GetGroupBox8().Enabled = True
+        txtSurf.Enabled = True
+        GetGroupBox5().Enabled = True
+        GetGroupBox6().Enabled = True
+        btnScrollPreview.Enabled = True
+
+        GetLabel5().Visible = False
+        donatePicture.Visible = False
+        GetButton7().Enabled = True
+
+        picPreview.Cursor = Cursors.Default
+
+        ' HTML shows group 10 and hides group 12, and TXT does the reverse. Any other type
+        ' disables group 10 but leaves its visibility unchanged, and hides group 12.
+        If cboFileType.SelectedItem = "HTML" Then
+            GetGroupBox10().Enabled = True
+            GetGroupBox10().Visible = True
+            GetGroupBox12().Enabled = False
+            GetGroupBox12().Visible = False
+
+
+        Else
+            GetGroupBox10().Enabled = False
+        End If
+
+        If cboFileType.SelectedItem = "TXT" Then
+            GetGroupBox10().Enabled = False
+            GetGroupBox10().Visible = False
+            GetGroupBox12().Enabled = True
+            GetGroupBox12().Visible = True
+        Else
+            GetGroupBox12().Enabled = False
+            GetGroupBox12().Visible = False
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnMarginLeftChanged(ByVal sender As System.Object, _
+                 ByVal e As EventArgs)
+        ' Val returns 0 for empty or non-numeric text, so "" or "abc" is rewritten as "0". "12abc"
+        ' stays unchanged, because Val reads 12. The preview is regenerated only when
+        ' _hasTitleEdits is True.
+        If Val(GetTextBox2().Text) = 0 Then
+            GetTextBox2().Text = "0"
+        End If
+
+        If _hasTitleEdits = False Then
+            Exit Sub
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnMarginTopChanged(ByVal sender As System.Object, _
+             ByVal e As EventArgs)
+        If Val(GetTextBox1().Text) = 0 Then
+            GetTextBox1().Text = "0"
+        End If
+
+        If _hasTitleEdits = False Then
+            Exit Sub
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnFileTypeChanged(ByVal sender As System.Object, _
+                          ByVal e As EventArgs)
+        If _generationInProgress = True Then
+            Exit Sub
+        End If
+
+        ' The group is enabled only if btnNextSite is enabled, which OpenLoadedBook does once a
+        ' document has been opened.
+        If cboFileType.SelectedItem = "HTML" Then
+            GetGroupBox10().Enabled = btnNextSite.Enabled
+            GetGroupBox10().Visible = True
+        Else
+            GetGroupBox10().Enabled = False
+        End If
+
+        If cboFileType.SelectedItem = "TXT" Then
+            GetGroupBox10().Visible = False
+            GetGroupBox12().Enabled = btnNextSite.Enabled
+            GetGroupBox12().Visible = True
+        Else
+            GetGroupBox12().Enabled = False
+            GetGroupBox12().Visible = False
+        End If
+
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnOpenOutputFolderClick(ByVal sender As System.Object, _
+                          ByVal e As EventArgs)
+        Dim C_DesktopFolder As String
+        Dim startsat As Integer
+
+        ' Takes the file name without its folder and extension, e.g. "C:\Docs\book.doc" gives
+        ' "book". A name without a dot is kept whole.
+        startsat = InStrRev(_sourcePath, "\", -1, CompareMethod.Binary)
+        If startsat > 0 Then
+            C_DesktopFolder = Mid$(_sourcePath, startsat + 1) 'enthaelt den dateinamen
+        Else
+            C_DesktopFolder = _sourcePath
+        End If
+
+        startsat = InStrRev(C_DesktopFolder, ".", -1, CompareMethod.Binary)
+        If startsat > 0 Then
+            C_DesktopFolder = Mid$(C_DesktopFolder, 1, startsat - 1) 'enthaelt den dateinamen
+        End If
+
+        ' Opens the desktop folder with that name, and does nothing if the folder does not exist.
+        If Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & C_DesktopFolder) = False Then
+            Exit Sub
+        End If
+
+        RunProgram(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & C_DesktopFolder)
+    End Sub
+
+End Class

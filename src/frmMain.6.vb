@@ -1,0 +1,115 @@
+Imports System.IO
+
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Returns the document's text, or an empty string if Word automation fails or no text file is
+    ''' produced.
+    ''' </summary>
+    Public Function ExtractDOC(ByVal strPath As String) As String
+        Try
+            Dim AppObject As Object
+            Dim DocObject As Object
+            AppObject = CreateObject("Word.Application")
+            AppObject.Visible = False
+            ' Opens read-only (third argument True) with the document window hidden (last argument
+            ' False).
+            DocObject = AppObject.Documents.Open(strPath, , True, , , , , , , , , False)
+            ' Format 7 is Word's Unicode text format, so the export is plain text.
+            DocObject.SaveAs(System.IO.Path.GetTempPath() & "temp_ebooks.txt", 7)
+            If _fileFormat = "UNICODE" Then
+                AppObject.Visible = True
+                DocObject.Close()
+            End If
+            DocObject.close(SaveChanges:=False)
+            AppObject.Quit()
+        Catch ex As Exception
+            Return [String].Empty
+        End Try
+        GC.Collect()
+        ' The temp file is read and then deleted, so a later call cannot pick up a stale export.
+        If File.Exists(System.IO.Path.GetTempPath() & "temp_ebooks.txt") Then
+            ExtractDOC = ReadTextFile(System.IO.Path.GetTempPath() & "temp_ebooks.txt")
+            File.Delete(System.IO.Path.GetTempPath() & "temp_ebooks.txt")
+        Else
+            Return [String].Empty
+        End If
+    End Function
+
+    Private Sub OnPanelVisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Not GetImagePanel().Visible Then
+            Return
+        End If
+        ' Skips the redraw while a generation is already running.
+        If _generationInProgress Then
+            Return
+        End If
+        AppStrings.SavedDocumentText = [String].Empty
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnTitleTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _hasTitleEdits = True
+    End Sub
+
+    Private Sub OnAuthorTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _hasTitleEdits = True
+    End Sub
+
+    Private Sub OnOptionChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _autoGenerateEnabled = True
+    End Sub
+
+    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If _generationInProgress Then
+            Return
+        End If
+        GenerateEbook(True)
+    End Sub
+
+    Private Sub OnEditSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' The dialog opens with the last saved text, and the pages are redrawn after it closes,
+        ' whatever the result.
+        ShowLibrary.libPath.Text = AppStrings.SavedDocumentText
+        ShowLibrary.ShowDialog()
+        GenerateEbook(True)
+    End Sub
+
+    ''' <summary>
+    ''' Enforces a minimum of 829 by 627 pixels. Resizing here raises Resize again, which then
+    ''' passes the checks.
+    ''' </summary>
+    Private Sub OnLoadEnforceMinSize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If Width < 829 Then Width = 829
+        If Height < 627 Then Height = 627
+        GenerateEbook(True)
+        Refresh()
+    End Sub
+
+    Private Sub OnNumericFieldsLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Val keeps only the leading number, so "12px" becomes 12 and "abc" becomes 0.
+        GetTextBox2().Text = Val(GetTextBox2().Text)
+        GetTextBox5().Text = Val(GetTextBox5().Text)
+        GetTextBox3().Text = Val(GetTextBox3().Text)
+        GetTextBox4().Text = Val(GetTextBox4().Text)
+        ' Redraws only after a layout change has set the flag. Nothing here clears it.
+        If _autoRegenerate Then
+            GenerateEbook(True)
+        End If
+    End Sub
+
+    Private Sub OnLayoutChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _autoRegenerate = True
+    End Sub
+
+    Private Sub OnPlaceholderClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub OnRunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        RunProgram(StringDecryptor.GetString(-1194932568))
+    End Sub
+
+End Class

@@ -1,0 +1,84 @@
+Imports System.Runtime.InteropServices
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Text
+Imports System.Web
+
+
+<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class frmMain
+    Inherits Form
+
+#Region " Declares "
+    ''' <summary>
+    ''' Auto picks the ANSI or Unicode entry point at run time. Because p2 is ByRef, the function
+    ''' receives a pointer to one 32-bit value, so this declaration only suits actions whose buffer
+    ''' is a single UInt32. A False result means the call failed; a Declare statement records the
+    ''' last error, so Marshal.GetLastWin32Error can read it.
+    ''' </summary>
+    Private Declare Auto Function SystemParametersInfo Lib "user32" ( _
+        ByVal p0 As UInt32, _
+        ByVal p1 As UInt32, _
+        ByRef p2 As UInt32, _
+        ByVal p3 As UInt32) As Boolean
+
+#End Region
+
+
+#Region " Synchronize Screen And Preview "
+    ''' <summary>
+    ''' These fields start as Nothing, 0 or False until code sets them. _fileNames stays Nothing,
+    ''' not an empty array, so check it before indexing or reading Length.
+    ''' </summary>
+    Private _fileNames() As String
+    Private _currentPage As Integer
+    Private _isConverting As Boolean
+    Private _sourcePath As String
+    Private _isLoaded As Boolean
+    Private _coverLoadPending As Boolean
+    Private _selectedName As String
+    Private _jpegQuality As Integer
+    Private _isTemplateChanged As Boolean
+    Private _generationInProgress As Boolean
+    Private _fileFormat As String
+    Private _hasTitleEdits As Boolean
+    Private _autoGenerateEnabled As Boolean
+    Private _autoRegenerate As Boolean
+
+#End Region
+
+    ''' <summary>
+    ''' InitializeComponent must run before anything touches the controls below, since they are
+    ''' Nothing until it creates them.
+    ''' </summary>
+    Public Sub New()
+
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' disposing is False when called from the finalizer, and managed objects must not be
+        ' touched then. _components is Nothing when the designer added no container-owned
+        ' components.
+        If disposing AndAlso _components IsNot Nothing Then
+            _components.Dispose()
+        End If
+        ' The base call releases the window handle and child controls, so it must run on every
+        ' path.
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private _components As System.ComponentModel.IContainer
+
+    Friend WithEvents _bottomMarginLabel As System.Windows.Forms.Label
+    Friend WithEvents _leftMarginBox As System.Windows.Forms.TextBox
+    Friend WithEvents _leftMarginLabel As System.Windows.Forms.Label
+    Friend WithEvents _marginTopTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _picPanel As System.Windows.Forms.Panel
+    Friend WithEvents _picPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents _donatePicture As System.Windows.Forms.PictureBox
+End Class
