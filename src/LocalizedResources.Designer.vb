@@ -11,4 +11,23 @@ Friend Module LocalizedResources
 
 	Private resourceCulture As Global.System.Globalization.CultureInfo
 
+	''' <summary>
+	'''   Returns the cached ResourceManager instance used by this class.
+	''' </summary>
+	<Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+	Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+		Get
+			If Object.ReferenceEquals(resourceMan, Nothing) Then
+				resourceMan = New Global.System.Resources.ResourceManager("eBook.LocalizedResources", GetType(LocalizedResources).Assembly)
+			End If
+			Return resourceMan
+		End Get
+	End Property
+
+	Friend ReadOnly Property ha() As System.Drawing.Bitmap
+		Get
+			Return CType(ResourceManager.GetObject("ha", resourceCulture), System.Drawing.Bitmap)
+		End Get
+	End Property
+
 End Module

@@ -5,14 +5,6 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents marginBottomBox As System.Windows.Forms.TextBox
-    Friend WithEvents bottomMarginLabel As System.Windows.Forms.Label
-    Friend WithEvents leftMarginBox As System.Windows.Forms.TextBox
-    Friend WithEvents leftMarginLabel As System.Windows.Forms.Label
-    Friend WithEvents marginTopTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents picPanel As System.Windows.Forms.Panel
-    Friend WithEvents picPreview As System.Windows.Forms.PictureBox
-    Friend WithEvents donatePicture As System.Windows.Forms.PictureBox
 
     Public Function ReadTextFile(ByVal filename As String) As String
         Dim readEncoding As System.Text.Encoding
@@ -25,8 +17,8 @@ Partial Public Class frmMain
         ' other entry is an encoding name from Encoding.GetEncodings and is used directly.
         ' TertiaryText must not change after load, or this comparison stops matching the list
         ' entry.
-        If Not GetComboBox7().SelectedItem = AppStrings.TertiaryText Then
-            readEncoding = System.Text.Encoding.GetEncoding(GetComboBox7().SelectedItem)
+        If Not ComboBox7.SelectedItem = AppStrings.TertiaryText Then
+            readEncoding = System.Text.Encoding.GetEncoding(ComboBox7.SelectedItem)
             reader = New StreamReader(filename, readEncoding)
             content = reader.ReadToEnd()
             reader.Close()
@@ -154,7 +146,7 @@ Partial Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As System.Object, _
 ByVal e As System.EventArgs) Handles MyBase.Load
-        txtReport.Text = String.Empty
+        Label13.Text = String.Empty
 
         Dim counter As Integer
         Dim intMajor As String
@@ -170,61 +162,61 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             AppStrings.TertiaryText = StringDecryptor.GetString(-1194929748)
         End If
 
-        GetLabel11().Text = AppStrings.QuaternaryText
+        Label11.Text = AppStrings.QuaternaryText
 
         ' Settings must be loaded before the tables "font" and "char1" are read further down.
         BookDataStore.ReadSettings()
 
         _isTemplateChanged = IsWordInstalled()
 
-        GetCheckBox3().Text = GetCheckBox3().Text & Chr(176)
-        GetCheckBox2().Text = GetCheckBox2().Text & Chr(176)
+        CheckBox3.Text = CheckBox3.Text & Chr(176)
+        CheckBox2.Text = CheckBox2.Text & Chr(176)
 
         'Font Size In List_Box
         For counter = 6 To 20
-            GetComboBox4().Items.Add(counter)
+            ComboBox4.Items.Add(counter)
         Next
         For counter = 22 To 32 Step 2
-            GetComboBox4().Items.Add(counter)
+            ComboBox4.Items.Add(counter)
         Next
-        GetComboBox4().SelectedIndex = 4
+        ComboBox4.SelectedIndex = 4
 
         ' Font Families In List_Box
         Dim currentFontFamily As FontFamily
         For Each currentFontFamily In FontFamily.Families
-            GetComboBox5().Items.Add(currentFontFamily.Name)
+            ComboBox5.Items.Add(currentFontFamily.Name)
         Next
-        If GetComboBox5().Items.Count > 0 Then
-            For counter = 0 To GetComboBox5().Items.Count - 1
+        If ComboBox5.Items.Count > 0 Then
+            For counter = 0 To ComboBox5.Items.Count - 1
                 ' The comparison is on the lower-cased family name, and the first match wins.
-                If LCase(GetComboBox5().Items.Item(counter)) = StringDecryptor.GetString(-1194929797) Then
-                    GetComboBox5().SelectedIndex = counter
+                If LCase(ComboBox5.Items.Item(counter)) = StringDecryptor.GetString(-1194929797) Then
+                    ComboBox5.SelectedIndex = counter
                     Exit For
                 End If
             Next counter
 
             If counter = -1 Then
-                GetComboBox5().SelectedIndex = 0
+                ComboBox5.SelectedIndex = 0
             End If
         End If
 
         Dim uppercase As Integer
 
         'Zeilenabstand
-        GetComboBox3().Items.Add("50%")
-        GetComboBox3().Items.Add("75%")
-        GetComboBox3().Items.Add("100%")
-        GetComboBox3().Items.Add("150%")
-        GetComboBox3().Items.Add("200%")
-        GetComboBox3().Items.Add("225%")
-        GetComboBox3().Items.Add("250%")
-        GetComboBox3().Items.Add("275%")
-        GetComboBox3().Items.Add(AppStrings.PrimaryText)
-        GetComboBox3().SelectedIndex = 1
+        ComboBox3.Items.Add("50%")
+        ComboBox3.Items.Add("75%")
+        ComboBox3.Items.Add("100%")
+        ComboBox3.Items.Add("150%")
+        ComboBox3.Items.Add("200%")
+        ComboBox3.Items.Add("225%")
+        ComboBox3.Items.Add("250%")
+        ComboBox3.Items.Add("275%")
+        ComboBox3.Items.Add(AppStrings.PrimaryText)
+        ComboBox3.SelectedIndex = 1
 
-        cboFileType.Items.Add(StringDecryptor.GetString(-1194926698))
-        cboFileType.Items.Add("HTML")
-        cboFileType.Items.Add("TXT")
+        ComboBox2.Items.Add(StringDecryptor.GetString(-1194926698))
+        ComboBox2.Items.Add("HTML")
+        ComboBox2.Items.Add("TXT")
 
         'Schriften
         Dim exists As Boolean
@@ -233,32 +225,32 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ' list.
         For counter = 0 To BookDataStore.BookData.Tables("font").Rows.Count - 1
             exists = False
-            For uppercase = 0 To GetComboBox6().Items.Count - 1
-                If BookDataStore.BookData.Tables("font").Rows(counter).Item("name") = GetComboBox6().Items.Item(uppercase) Then
+            For uppercase = 0 To ComboBox6.Items.Count - 1
+                If BookDataStore.BookData.Tables("font").Rows(counter).Item("name") = ComboBox6.Items.Item(uppercase) Then
                     exists = True
                     Exit For
                 End If
             Next uppercase
             If Not exists Then
-                GetComboBox6().Items.Add(BookDataStore.BookData.Tables("font").Rows(counter).Item("name"))
+                ComboBox6.Items.Add(BookDataStore.BookData.Tables("font").Rows(counter).Item("name"))
             End If
         Next counter
 
         ' There is no Exit For, so the last matching entry wins. If nothing matches, SelectedIndex
         ' stays -1 and falls back to the first entry.
-        For counter = 0 To GetComboBox6().Items.Count - 1
-            If GetComboBox6().Items.Item(counter) = BookDataStore.BookData.Tables("char1").Rows(0).Item("name") Then
-                GetComboBox6().SelectedIndex = counter
+        For counter = 0 To ComboBox6.Items.Count - 1
+            If ComboBox6.Items.Item(counter) = BookDataStore.BookData.Tables("char1").Rows(0).Item("name") Then
+                ComboBox6.SelectedIndex = counter
             End If
         Next counter
 
-        If GetComboBox6().SelectedIndex = -1 Then
-            GetComboBox6().SelectedIndex = 0
+        If ComboBox6.SelectedIndex = -1 Then
+            ComboBox6.SelectedIndex = 0
         End If
 
         ' The automatic entry goes first so that index 0 selects it. The encoding names follow in
         ' sorted order.
-        GetComboBox7().Items.Add(AppStrings.TertiaryText)
+        ComboBox7.Items.Add(AppStrings.TertiaryText)
         'Encodings, Codepages..
         Dim EncInfo() As System.Text.EncodingInfo = System.Text.Encoding.GetEncodings
         Dim objAry(EncInfo.Length - 1) As Object
@@ -267,14 +259,14 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         Next counter
         Array.Sort(objAry)
         For counter = 0 To EncInfo.Length - 1
-            GetComboBox7().Items.Add(objAry(counter))
+            ComboBox7.Items.Add(objAry(counter))
         Next
-        GetComboBox7().SelectedIndex = 0
+        ComboBox7.SelectedIndex = 0
 
     End Sub
 
     Private Sub ReloadPreview(ByVal sender As System.Object, _
-                               ByVal e As System.EventArgs)
+                               ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         SaveCurrentEntry()
         ' While the flag is set, change handlers raised by LoadSelectedEntry return early, so the
         ' preview is generated once, at the end.
@@ -339,9 +331,9 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         End If
 
 
-        If GetCheckBox3().Checked = True Then
+        If CheckBox3.Checked = True Then
             _isConverting = True
-            GetCheckBox2().Checked = False
+            CheckBox2.Checked = False
         End If
 
         GenerateEbook(True)
@@ -358,9 +350,9 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             Exit Sub
         End If
 
-        If GetCheckBox2().Checked = True Then
+        If CheckBox2.Checked = True Then
             _isConverting = True
-            GetCheckBox3().Checked = False
+            CheckBox3.Checked = False
         End If
 
         GenerateEbook(True)
@@ -408,43 +400,43 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             End If
         End If
 
-        GetButton1().Enabled = True
-        GetGroupBox4().Enabled = True
-        btnNextSite.Enabled = True
-        GetGroupBox7().Enabled = True
-        GetGroupBox8().Enabled = True
-        txtSurf.Enabled = True
-        GetGroupBox5().Enabled = True
-        GetGroupBox6().Enabled = True
-        btnScrollPreview.Enabled = True
+        Button1.Enabled = True
+        GroupBox4.Enabled = True
+        GroupBox9.Enabled = True
+        GroupBox7.Enabled = True
+        GroupBox8.Enabled = True
+        GroupBox3.Enabled = True
+        GroupBox5.Enabled = True
+        GroupBox6.Enabled = True
+        GroupBox13.Enabled = True
 
-        GetLabel5().Visible = False
-        donatePicture.Visible = False
-        GetButton7().Enabled = True
+        Label5.Visible = False
+        PictureBox2.Visible = False
+        Button7.Enabled = True
 
-        picPreview.Cursor = Cursors.Default
+        PictureBox1.Cursor = Cursors.Default
 
         ' HTML shows group 10 and hides group 12, and TXT does the reverse. Any other type
         ' disables group 10 but leaves its visibility unchanged, and hides group 12.
-        If cboFileType.SelectedItem = "HTML" Then
-            GetGroupBox10().Enabled = True
-            GetGroupBox10().Visible = True
-            GetGroupBox12().Enabled = False
-            GetGroupBox12().Visible = False
+        If ComboBox2.SelectedItem = "HTML" Then
+            GroupBox10.Enabled = True
+            GroupBox10.Visible = True
+            GroupBox12.Enabled = False
+            GroupBox12.Visible = False
 
 
         Else
-            GetGroupBox10().Enabled = False
+            GroupBox10.Enabled = False
         End If
 
-        If cboFileType.SelectedItem = "TXT" Then
-            GetGroupBox10().Enabled = False
-            GetGroupBox10().Visible = False
-            GetGroupBox12().Enabled = True
-            GetGroupBox12().Visible = True
+        If ComboBox2.SelectedItem = "TXT" Then
+            GroupBox10.Enabled = False
+            GroupBox10.Visible = False
+            GroupBox12.Enabled = True
+            GroupBox12.Visible = True
         Else
-            GetGroupBox12().Enabled = False
-            GetGroupBox12().Visible = False
+            GroupBox12.Enabled = False
+            GroupBox12.Visible = False
         End If
 
         GenerateEbook(True)
@@ -455,8 +447,8 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ' Val returns 0 for empty or non-numeric text, so "" or "abc" is rewritten as "0". "12abc"
         ' stays unchanged, because Val reads 12. The preview is regenerated only when
         ' _hasTitleEdits is True.
-        If Val(GetTextBox2().Text) = 0 Then
-            GetTextBox2().Text = "0"
+        If Val(TextBox2.Text) = 0 Then
+            TextBox2.Text = "0"
         End If
 
         If _hasTitleEdits = False Then
@@ -468,8 +460,8 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnMarginTopChanged(ByVal sender As System.Object, _
              ByVal e As EventArgs)
-        If Val(GetTextBox1().Text) = 0 Then
-            GetTextBox1().Text = "0"
+        If Val(TextBox1.Text) = 0 Then
+            TextBox1.Text = "0"
         End If
 
         If _hasTitleEdits = False Then
@@ -485,22 +477,22 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             Exit Sub
         End If
 
-        ' The group is enabled only if btnNextSite is enabled, which OpenLoadedBook does once a
+        ' The group is enabled only if GroupBox9 is enabled, which OpenLoadedBook does once a
         ' document has been opened.
-        If cboFileType.SelectedItem = "HTML" Then
-            GetGroupBox10().Enabled = btnNextSite.Enabled
-            GetGroupBox10().Visible = True
+        If ComboBox2.SelectedItem = "HTML" Then
+            GroupBox10.Enabled = GroupBox9.Enabled
+            GroupBox10.Visible = True
         Else
-            GetGroupBox10().Enabled = False
+            GroupBox10.Enabled = False
         End If
 
-        If cboFileType.SelectedItem = "TXT" Then
-            GetGroupBox10().Visible = False
-            GetGroupBox12().Enabled = btnNextSite.Enabled
-            GetGroupBox12().Visible = True
+        If ComboBox2.SelectedItem = "TXT" Then
+            GroupBox10.Visible = False
+            GroupBox12.Enabled = GroupBox9.Enabled
+            GroupBox12.Visible = True
         Else
-            GetGroupBox12().Enabled = False
-            GetGroupBox12().Visible = False
+            GroupBox12.Enabled = False
+            GroupBox12.Visible = False
         End If
 
         GenerateEbook(True)

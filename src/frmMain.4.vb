@@ -297,11 +297,11 @@ Partial Public Class frmMain
         ' Saved text from the previous document is cleared before conversion. Unlike the open
         ' dialog path, a drop does not set _coverLoadPending.
         AppStrings.SavedDocumentText = String.Empty
-        ConvertSourceFile()
+        OpenLoadedBook()
 
     End Sub
 
-    Private Sub OnOpenFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenTemplateClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim fd As New OpenFileDialog
         fd.CheckFileExists = True
         fd.Filter = StringDecryptor.GetString(-1194931238)
@@ -311,7 +311,7 @@ Partial Public Class frmMain
         _sourcePath = fd.FileName
         AppStrings.SavedDocumentText = String.Empty
         _coverLoadPending = True
-        ConvertSourceFile()
+        OpenLoadedBook()
     End Sub
 
     Private Function ChooseFontStyle(ByVal fontName As String) As FontStyle
@@ -337,7 +337,7 @@ Partial Public Class frmMain
 #Region " Form Events "
 
     Private Sub OnVisibleGenerate(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not frmInstructions.Visible Then Exit Sub
+        If Not Me.Visible Then Exit Sub
         ' Skips the call while a generation is running, so this event cannot start a second one.
         If _generationInProgress Then Exit Sub
         ' Unlike OnShownGenerate, this handler clears the saved text before generating.
@@ -381,7 +381,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub OnShownGenerate(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not frmInstructions.Visible Then Exit Sub
+        If Not Me.Visible Then Exit Sub
         If _generationInProgress Then Exit Sub
         GenerateEbook(True)
     End Sub

@@ -39,7 +39,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub OnPanelVisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not GetImagePanel().Visible Then
+        If Not Panel1.Visible Then
             Return
         End If
         ' Skips the redraw while a generation is already running.
@@ -90,10 +90,10 @@ Partial Public Class frmMain
 
     Private Sub OnNumericFieldsLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Val keeps only the leading number, so "12px" becomes 12 and "abc" becomes 0.
-        GetTextBox2().Text = Val(GetTextBox2().Text)
-        GetTextBox5().Text = Val(GetTextBox5().Text)
-        GetTextBox3().Text = Val(GetTextBox3().Text)
-        GetTextBox4().Text = Val(GetTextBox4().Text)
+        TextBox2.Text = Val(TextBox2.Text)
+        TextBox5.Text = Val(TextBox5.Text)
+        TextBox3.Text = Val(TextBox3.Text)
+        TextBox4.Text = Val(TextBox4.Text)
         ' Redraws only after a layout change has set the flag. Nothing here clears it.
         If _autoRegenerate Then
             GenerateEbook(True)

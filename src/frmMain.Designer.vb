@@ -1,82 +1,82 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents _groupPreview As System.Windows.Forms.GroupBox
-    Friend WithEvents _groupPlayer As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
 
-    Friend WithEvents _screenHeightLabel As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
 
-    Friend WithEvents _screenWidthLabel As System.Windows.Forms.Label
-    Friend WithEvents _screenHeightTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _screenWidthTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _mp3PlayerComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
 
-    Friend WithEvents _imageTypeLabel As System.Windows.Forms.Label
-    Friend WithEvents _imageTypeComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _pageGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
 
-    Friend WithEvents _pagesLabel As System.Windows.Forms.Label
-    Friend WithEvents _pagesPerFolderComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _convertButton As System.Windows.Forms.Button
-    Friend WithEvents _openButton As System.Windows.Forms.Button
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
 
-    Friend WithEvents _loadingLabel As System.Windows.Forms.Label
-    Friend WithEvents _progressBar As System.Windows.Forms.ProgressBar
-    Friend WithEvents _resultsButton As System.Windows.Forms.Button
-    Friend WithEvents _copyToPlayerButton As System.Windows.Forms.Button
-    Friend WithEvents _openTemplateButton As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
 
-    Friend WithEvents _tabControl As System.Windows.Forms.TabControl
-    Friend WithEvents _tabPage1 As System.Windows.Forms.TabPage
-    Friend WithEvents _imageGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _antialiasCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _rotate270CheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _rotate90CheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _pageNumbersCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _inverseCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
 
-    Friend WithEvents _tabPage3 As System.Windows.Forms.TabPage
-    Friend WithEvents _tabPage4 As System.Windows.Forms.TabPage
-    Friend WithEvents _returnsGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _ignoreEntersCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _rightToLeftCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _orientationGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox7 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
 
-    Friend WithEvents _tabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents _fontGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _fontLabel As System.Windows.Forms.Label
-    Friend WithEvents _fontSizeComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _fontComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
 
-    Friend WithEvents _colorsGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _colorLabel As System.Windows.Forms.Label
-    Friend WithEvents _colorTitleLabel As System.Windows.Forms.Label
-    Friend WithEvents _foreColorLabel As System.Windows.Forms.Label
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
 
-    Friend WithEvents _backColorLabel As System.Windows.Forms.Label
-    Friend WithEvents _backgroundGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _backgroundImageTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _browseBackgroundButton As System.Windows.Forms.Button
-    Friend WithEvents _urlLabel As System.Windows.Forms.Label
-    Friend WithEvents _mp3MakerComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _jpegGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _jpegQualityTrackBar As Dotnetrix.Controls.TrackBar
-    Friend WithEvents _jpegQualityLabel As System.Windows.Forms.Label
-    Friend WithEvents _filesizeLabel As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents TrackBar1 As Dotnetrix.Controls.TrackBar
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
 
-    Friend WithEvents _mp3PlayerContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _resetTemplateMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _resetAllTemplatesMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _encodingComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _miscGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _pngGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _compressPngCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _editDocumentButton As System.Windows.Forms.Button
-    Friend WithEvents _tabPage5 As System.Windows.Forms.TabPage
-    Friend WithEvents _marginsGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _marginTitleLabel As System.Windows.Forms.Label
-    Friend WithEvents _marginRightTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _marginRightLabel As System.Windows.Forms.Label
-    Friend WithEvents _marginBottomBox As System.Windows.Forms.TextBox
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox8 As System.Windows.Forms.CheckBox
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox13 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
 
 End Class

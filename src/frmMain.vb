@@ -74,11 +74,11 @@ Partial Public Class frmMain
     'Required by the Windows Form Designer
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents _bottomMarginLabel As System.Windows.Forms.Label
-    Friend WithEvents _leftMarginBox As System.Windows.Forms.TextBox
-    Friend WithEvents _leftMarginLabel As System.Windows.Forms.Label
-    Friend WithEvents _marginTopTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _picPanel As System.Windows.Forms.Panel
-    Friend WithEvents _picPreview As System.Windows.Forms.PictureBox
-    Friend WithEvents _donatePicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
 End Class

@@ -1,0 +1,58 @@
+''' <summary>
+''' Starts the main form as the program does and checks the player templates from the settings
+''' file. Each test begins with the settings file as it was shipped.
+''' </summary>
+<Collection("Form")>
+Public Class TemplateTests
+
+    Private Shared _shippedSettings As String
+
+    Public Sub New()
+        Dim settings As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "eBook.xml")
+        If _shippedSettings Is Nothing Then _shippedSettings = File.ReadAllText(settings)
+        File.WriteAllText(settings, _shippedSettings)
+        AppStrings.SavedDocumentText = String.Empty
+    End Sub
+
+    Friend Shared Function StartForm() As frmMain
+        Dim form As New frmMain()
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub StartShowsTheLastChosenTemplate()
+        Dim form As frmMain = StartForm()
+        Assert.Equal(New Object() {"Generic", "Pocket"}, form.ComboBox6.Items.Cast(Of Object)().ToArray())
+        Assert.Equal("Generic", form.ComboBox6.SelectedItem)
+        Assert.Equal(New Object() {"Midi 176x220", "Mini 128x160"}, form.ComboBox1.Items.Cast(Of Object)().ToArray())
+        Assert.Equal("Midi 176x220", form.ComboBox1.SelectedItem)
+        Assert.Equal("176", form.TextBox2.Text)
+        Assert.Equal("220", form.TextBox1.Text)
+        Assert.Equal("DejaVu Sans", form.ComboBox5.SelectedItem)
+        Assert.Equal(10, form.ComboBox4.SelectedItem)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChangedTemplateIsThereAfterTheNextStart()
+        Dim form As frmMain = StartForm()
+        form.TextBox2.Text = "200"
+        form.ComboBox6.SelectedItem = "Pocket"
+        Assert.Equal("Pocket 240x320", form.ComboBox1.SelectedItem)
+        Assert.Equal("240", form.TextBox2.Text)
+        form.ComboBox4.SelectedItem = 14
+        form.Close()
+
+        form = StartForm()
+        Assert.Equal("Pocket", form.ComboBox6.SelectedItem)
+        Assert.Equal("Pocket 240x320", form.ComboBox1.SelectedItem)
+        Assert.Equal(14, form.ComboBox4.SelectedItem)
+        form.ComboBox6.SelectedItem = "Generic"
+        Assert.Equal("Midi 176x220", form.ComboBox1.SelectedItem)
+        Assert.Equal("200", form.TextBox2.Text)
+        form.Close()
+    End Sub
+
+End Class
