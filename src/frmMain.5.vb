@@ -170,7 +170,7 @@ Partial Public Class frmMain
         RightMargin = Val(TextBox4.Text)
         BottomMargin = Val(TextBox5.Text)
 
-        ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format16bppRgb565)
+        ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         G2 = Graphics.FromImage(ThisPage)
         If CheckBox1.Checked Then
             G2.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
@@ -455,7 +455,7 @@ Partial Public Class frmMain
                         ' runs.
                         Application.DoEvents()
                         ' The page is first written to a temporary file. This lets the preview
-                        ' show the saved encoding and lets Label1 show the file size.
+                        ' show the saved encoding and lets Label13 show the file size.
                         If File.Exists(Path.GetTempPath() & StringDecryptor.GetString(-1194932096)) Then File.Delete(Path.GetTempPath() & StringDecryptor.GetString(-1194932096))
 
                         Select Case ComboBox2.SelectedItem
@@ -505,7 +505,7 @@ Partial Public Class frmMain
                             File.Delete(Path.GetTempPath() & StringDecryptor.GetString(-1194932096))
                             ' The size is shown in whole KB using banker's rounding. For example,
                             ' 51712 bytes is 50.5 KB, which rounds to 50.
-                            Label1.Text = Math.Round(files / 1024) & StringDecryptor.GetString(-1194931734)
+                            Label13.Text = Math.Round(files / 1024) & StringDecryptor.GetString(-1194931734)
                         Catch ex As Exception
 
                         End Try
@@ -632,7 +632,7 @@ Partial Public Class frmMain
                         ' drawing size is made. G2 is rebound to it, since the old Graphics draws
                         ' on the old bitmap.
                         If CheckBox3.Checked Or CheckBox2.Checked Then
-                            ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format16bppRgb565)
+                            ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                             G2 = Graphics.FromImage(ThisPage)
                             If CheckBox1.Checked Then
                                 G2.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
