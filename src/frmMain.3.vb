@@ -154,7 +154,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = Me.Text & "	" & intMajor
         'intMajor = String suffix for Application Version
         Dim strCulture As String = System.Globalization.CultureInfo.CurrentCulture.Name
-        ' The German texts must be set before the line-spacing and encoding lists below are
+        ' The German texts must be set before the pages-per-folder and encoding lists below are
         ' filled, because those lists add these values.
         If Mid(strCulture.ToLower, 1, 2) = "de" Then
             AppStrings.PrimaryText = StringDecryptor.GetString(-1194929722)
@@ -202,21 +202,21 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim uppercase As Integer
 
-        'Zeilenabstand
-        ComboBox3.Items.Add("50%")
-        ComboBox3.Items.Add("75%")
-        ComboBox3.Items.Add("100%")
-        ComboBox3.Items.Add("150%")
-        ComboBox3.Items.Add("200%")
-        ComboBox3.Items.Add("225%")
-        ComboBox3.Items.Add("250%")
-        ComboBox3.Items.Add("275%")
+        'Seiten pro Ordner
+        ComboBox3.Items.Add("50")
+        ComboBox3.Items.Add("75")
+        ComboBox3.Items.Add("100")
+        ComboBox3.Items.Add("150")
+        ComboBox3.Items.Add("200")
+        ComboBox3.Items.Add("225")
+        ComboBox3.Items.Add("250")
+        ComboBox3.Items.Add("275")
         ComboBox3.Items.Add(AppStrings.PrimaryText)
         ComboBox3.SelectedIndex = 1
 
         ComboBox2.Items.Add(StringDecryptor.GetString(-1194926698))
-        ComboBox2.Items.Add("HTML")
-        ComboBox2.Items.Add("TXT")
+        ComboBox2.Items.Add(StringDecryptor.GetString(-1194927079))
+        ComboBox2.Items.Add(StringDecryptor.GetString(-1194927137))
 
         'Schriften
         Dim exists As Boolean
@@ -277,7 +277,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub SaveFiles_Click(ByVal sender As System.Object, _
-                               ByVal e As EventArgs)
+                               ByVal e As EventArgs) Handles Button1.Click
         ' While the wait cursor is shown, a click only sets _isLoaded and does nothing else.
         If Cursor = Cursors.WaitCursor Then
             _isLoaded = True
@@ -289,7 +289,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnSettingChanged1(ByVal sender As System.Object, _
-                               ByVal e As EventArgs)
+                               ByVal e As EventArgs) Handles ComboBox4.SelectedIndexChanged
         ' Skipped while ReloadPreview is loading an entry, so loading does not trigger repeated
         ' previews.
         If _generationInProgress = True Then
@@ -300,7 +300,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnSettingChanged2(ByVal sender As System.Object, _
-                                 ByVal e As EventArgs)
+                                 ByVal e As EventArgs) Handles ComboBox5.SelectedIndexChanged
         If _generationInProgress = True Then
             Exit Sub
         End If
@@ -309,7 +309,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnSettingChanged3(ByVal sender As System.Object, _
-                                ByVal e As EventArgs)
+                                ByVal e As EventArgs) Handles CheckBox1.CheckedChanged, CheckBox4.CheckedChanged, CheckBox5.CheckedChanged, CheckBox6.CheckedChanged, CheckBox7.CheckedChanged, CheckBox8.CheckedChanged
         If _generationInProgress = True Then
             Exit Sub
         End If
@@ -318,7 +318,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnLetterCheckedChanged(ByVal sender As System.Object, _
-                               ByVal e As EventArgs)
+                               ByVal e As EventArgs) Handles CheckBox3.CheckedChanged
         ' Unchecking the other box raises its handler, which exits on _isConverting, so the
         ' preview is generated only once. Checking one box clears the other; unchecking a box
         ' leaves the other unchanged.
@@ -341,7 +341,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnA4CheckedChanged(ByVal sender As System.Object, _
-                               ByVal e As EventArgs)
+                               ByVal e As EventArgs) Handles CheckBox2.CheckedChanged
         If _isConverting = True Then
             Exit Sub
         End If
@@ -359,7 +359,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         _isConverting = False
     End Sub
     Private Sub OnOpenFileClick(ByVal sender As System.Object, _
-                               ByVal e As EventArgs)
+                               ByVal e As EventArgs) Handles Button2.Click
         Dim OpenFileDialog As New OpenFileDialog()
         OpenFileDialog.CheckFileExists = True
 
@@ -416,9 +416,9 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
         PictureBox1.Cursor = Cursors.Default
 
-        ' HTML shows group 10 and hides group 12, and TXT does the reverse. Any other type
+        ' JPEG shows group 10 and hides group 12, and PNG does the reverse. Any other type
         ' disables group 10 but leaves its visibility unchanged, and hides group 12.
-        If ComboBox2.SelectedItem = "HTML" Then
+        If ComboBox2.SelectedItem = StringDecryptor.GetString(-1194927079) Then
             GroupBox10.Enabled = True
             GroupBox10.Visible = True
             GroupBox12.Enabled = False
@@ -429,7 +429,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             GroupBox10.Enabled = False
         End If
 
-        If ComboBox2.SelectedItem = "TXT" Then
+        If ComboBox2.SelectedItem = StringDecryptor.GetString(-1194927137) Then
             GroupBox10.Enabled = False
             GroupBox10.Visible = False
             GroupBox12.Enabled = True
@@ -443,7 +443,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnMarginLeftChanged(ByVal sender As System.Object, _
-                 ByVal e As EventArgs)
+                 ByVal e As EventArgs) Handles TextBox2.TextChanged
         ' Val returns 0 for empty or non-numeric text, so "" or "abc" is rewritten as "0". "12abc"
         ' stays unchanged, because Val reads 12. The preview is regenerated only when
         ' _hasTitleEdits is True.
@@ -459,7 +459,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnMarginTopChanged(ByVal sender As System.Object, _
-             ByVal e As EventArgs)
+             ByVal e As EventArgs) Handles TextBox1.TextChanged
         If Val(TextBox1.Text) = 0 Then
             TextBox1.Text = "0"
         End If
@@ -472,21 +472,21 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnFileTypeChanged(ByVal sender As System.Object, _
-                          ByVal e As EventArgs)
+                          ByVal e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         If _generationInProgress = True Then
             Exit Sub
         End If
 
         ' The group is enabled only if GroupBox9 is enabled, which OpenLoadedBook does once a
         ' document has been opened.
-        If ComboBox2.SelectedItem = "HTML" Then
+        If ComboBox2.SelectedItem = StringDecryptor.GetString(-1194927079) Then
             GroupBox10.Enabled = GroupBox9.Enabled
             GroupBox10.Visible = True
         Else
             GroupBox10.Enabled = False
         End If
 
-        If ComboBox2.SelectedItem = "TXT" Then
+        If ComboBox2.SelectedItem = StringDecryptor.GetString(-1194927137) Then
             GroupBox10.Visible = False
             GroupBox12.Enabled = GroupBox9.Enabled
             GroupBox12.Visible = True
@@ -499,7 +499,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub OnOpenOutputFolderClick(ByVal sender As System.Object, _
-                          ByVal e As EventArgs)
+                          ByVal e As EventArgs) Handles Button3.Click
         Dim C_DesktopFolder As String
         Dim startsat As Integer
 

@@ -301,7 +301,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnOpenTemplateClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenTemplateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim fd As New OpenFileDialog
         fd.CheckFileExists = True
         fd.Filter = StringDecryptor.GetString(-1194931238)
@@ -336,7 +336,7 @@ Partial Public Class frmMain
 
 #Region " Form Events "
 
-    Private Sub OnVisibleGenerate(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnVisibleGenerate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Exit Sub
         ' Skips the call while a generation is running, so this event cannot start a second one.
         If _generationInProgress Then Exit Sub
@@ -380,7 +380,7 @@ Partial Public Class frmMain
         Return Nothing
     End Function
 
-    Private Sub OnShownGenerate(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnShownGenerate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If Not Me.Visible Then Exit Sub
         If _generationInProgress Then Exit Sub
         GenerateEbook(True)

@@ -38,7 +38,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Sub OnPanelVisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPanelVisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         If Not Panel1.Visible Then
             Return
         End If
@@ -50,26 +50,26 @@ Partial Public Class frmMain
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnTitleTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnTitleTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.KeyPress
         _hasTitleEdits = True
     End Sub
 
-    Private Sub OnAuthorTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnAuthorTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.KeyPress
         _hasTitleEdits = True
     End Sub
 
-    Private Sub OnOptionChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOptionChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         _autoGenerateEnabled = True
     End Sub
 
-    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged, TrackBar1.Scroll
         If _generationInProgress Then
             Return
         End If
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnEditSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnEditSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' The dialog opens with the last saved text, and the pages are redrawn after it closes,
         ' whatever the result.
         ShowLibrary.libPath.Text = AppStrings.SavedDocumentText
@@ -88,11 +88,11 @@ Partial Public Class frmMain
         Refresh()
     End Sub
 
-    Private Sub OnNumericFieldsLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnNumericFieldsLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.Leave, TextBox5.Leave, TextBox6.Leave, TextBox7.Leave
         ' Val keeps only the leading number, so "12px" becomes 12 and "abc" becomes 0.
         TextBox2.Text = Val(TextBox2.Text)
         TextBox5.Text = Val(TextBox5.Text)
-        TextBox3.Text = Val(TextBox3.Text)
+        TextBox6.Text = Val(TextBox6.Text)
         TextBox4.Text = Val(TextBox4.Text)
         ' Redraws only after a layout change has set the flag. Nothing here clears it.
         If _autoRegenerate Then
@@ -100,7 +100,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnLayoutChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnLayoutChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged, TextBox5.TextChanged, TextBox6.TextChanged, TextBox7.TextChanged
         _autoRegenerate = True
     End Sub
 
@@ -108,7 +108,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnRunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label11.Click, PictureBox2.Click
         RunProgram(StringDecryptor.GetString(-1194932568))
     End Sub
 
