@@ -5,21 +5,9 @@
 <Collection("Form")>
 Public Class TemplateTests
 
-    Private Shared _shippedSettings As String
-
     Public Sub New()
-        Dim settings As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "eBook.xml")
-        If _shippedSettings Is Nothing Then _shippedSettings = File.ReadAllText(settings)
-        File.WriteAllText(settings, _shippedSettings)
-        AppStrings.SavedDocumentText = String.Empty
+        FormDriver.ResetSettings()
     End Sub
-
-    Friend Shared Function StartForm() As frmMain
-        Dim form As New frmMain()
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
 
     <Fact>
     Public Sub StartShowsTheLastChosenTemplate()
