@@ -133,8 +133,9 @@ Public Class PreviewTests
 
     <Fact>
     Public Sub AnotherEncodingReadsTheTextAgain()
-        File.WriteAllText(WriteDocument("greeting.txt", ""), "Grüße", New System.Text.UTF8Encoding(False))
-        OpenDocument(_form, Path.Combine(Path.GetTempPath(), "ebook-tests", "greeting.txt"))
+        Dim greeting As String = WriteDocument("greeting.txt", "")
+        File.WriteAllText(greeting, "Grüße", New System.Text.UTF8Encoding(False))
+        OpenDocument(_form, greeting)
         Assert.Equal("Grüße", AppStrings.SavedDocumentText)
         _form.ComboBox7.SelectedItem = "us-ascii"
         Assert.Equal("Gr????e", AppStrings.SavedDocumentText)
