@@ -20,8 +20,11 @@ Partial Public Class frmMain
         If Not ComboBox7.SelectedItem = AppStrings.TertiaryText Then
             readEncoding = System.Text.Encoding.GetEncoding(ComboBox7.SelectedItem)
             reader = New StreamReader(filename, readEncoding)
-            content = reader.ReadToEnd()
-            reader.Close()
+            Try
+                content = reader.ReadToEnd()
+            Finally
+                reader.Close()
+            End Try
             Return content
         End If
 
@@ -34,6 +37,7 @@ Partial Public Class frmMain
             autoReader = Nothing
             ReadTextFile = autoContent
         Catch ex As Exception
+            If autoReader IsNot Nothing Then autoReader.Close()
             MsgBox(StringDecryptor.GetString(-1194928845), MsgBoxStyle.Critical, StringDecryptor.GetString(-1194929414))
             ReadTextFile = String.Empty
         End Try
@@ -56,6 +60,7 @@ Partial Public Class frmMain
             If versionKey IsNot Nothing AndAlso versionKey.GetValue(String.Empty) IsNot Nothing Then
                 _fileFormat = CStr(versionKey.GetValue(String.Empty))
             End If
+            If versionKey IsNot Nothing Then versionKey.Close()
         End If
     End Function
 
@@ -195,7 +200,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
                 End If
             Next counter
 
-            If counter = -1 Then
+            If counter = ComboBox5.Items.Count Then
                 ComboBox5.SelectedIndex = 0
             End If
         End If

@@ -142,10 +142,10 @@ Partial Public Class frmMain
                     ' matches at or after that position.
                     intStart = InStr(intStart, arrInputText(i).ToLower, StringDecryptor.GetString(-1194931571))
                     If intStart > 0 Then
-                        intEnd = InStr(intStart, arrInputText(i), StringDecryptor.GetString(-1194931585))
+                        intEnd = InStr(intStart + 7, arrInputText(i), StringDecryptor.GetString(-1194931585))
                         ' The name starts 7 characters after the second marker, measured from
-                        ' intStart.
-                        strHTMFileName = Mid(arrInputText(i), intStart + 7, intEnd - intStart - 7)
+                        ' intStart, and ends at the closing delimiter that follows it.
+                        If intEnd > 0 Then strHTMFileName = Mid(arrInputText(i), intStart + 7, intEnd - intStart - 7)
                     End If
 
                     If File.Exists(Path.GetTempPath & StringDecryptor.GetString(-1194930925) & strHTMFileName) Then

@@ -195,6 +195,7 @@ Partial Public Class frmMain
         If File.Exists(TextBox3.Text) Then
             Dim m_Image As New Bitmap(TextBox3.Text)
             G2.DrawImage(m_Image, 0, 0, m_Image.Width, m_Image.Height)
+            m_Image.Dispose()
         End If
 
         ' The text is read only while the cache is empty. Later runs reuse it, so settings can
@@ -296,7 +297,7 @@ Partial Public Class frmMain
                         ' their values.
                         p = InStr(l, AppStrings.SavedDocumentText, StringDecryptor.GetString(-1194932059))
                         If p > 0 Then
-                            sChapterName = Mid(AppStrings.SavedDocumentText, l + 2, p - l - 2)
+                            sChapterName = String.Join("_", Mid(AppStrings.SavedDocumentText, l + 2, p - l - 2).Split(Path.GetInvalidFileNameChars()))
                             l = p + 2
                             If Mid(AppStrings.SavedDocumentText, l, 1) = StringDecryptor.GetString(-1194929479) Then
                                 l += 1
@@ -419,12 +420,15 @@ Partial Public Class frmMain
                                 End If
 
                                 G2.DrawImage(CoverImage, CInt((PageWidth - width) / 2), CInt((PageHeightConst - height) / 2), width, height)
+                                CoverImage.Dispose()
                             End If
                         End If
                         If CheckBox4.Checked Then
                             ' The number is drawn at 7 points but measured at 8, which leaves a
                             ' small gap on the right.
-                            G2.DrawString(iChapterIndex.ToString, New Font(StringDecryptor.GetString(-1194927097), 7, fs), FontBrush, PageWidth - TextRenderer.MeasureText(iChapterIndex.ToString, New Font(StringDecryptor.GetString(-1194927097), 8, fs)).Width, 1)
+                            Using numberFont As New Font(StringDecryptor.GetString(-1194927097), 7, fs), measureFont As New Font(StringDecryptor.GetString(-1194927097), 8, fs)
+                                G2.DrawString(iChapterIndex.ToString, numberFont, FontBrush, PageWidth - TextRenderer.MeasureText(iChapterIndex.ToString, measureFont).Width, 1)
+                            End Using
                         End If
 
                         ' RotateFlip turns the bitmap in place and swaps its width and height.
@@ -466,7 +470,7 @@ Partial Public Class frmMain
 
                                     If Not File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & StringDecryptor.GetString(-1194932111)) Then
                                         MsgBox(StringDecryptor.GetString(-1194932122), MsgBoxStyle.OkOnly)
-                                        Exit Sub
+                                        Exit Do
                                     Else
                                         If File.Exists(Path.GetTempPath() & StringDecryptor.GetString(-1194932157)) Then File.Delete(Path.GetTempPath() & StringDecryptor.GetString(-1194932157))
                                         ThisPage.Save(Path.GetTempPath() & StringDecryptor.GetString(-1194932157), ImageFormat)
@@ -561,9 +565,10 @@ Partial Public Class frmMain
 
                         End If
 
-                        If _coverLoadPending Then
-                            ' In chapter mode the file is named after the chapter. Two chapters
-                            ' with the same name give the same OutputName.
+                        If _coverLoadPending And Not (iChapterIndex = 1 And BookCover <> String.Empty) Then
+                            ' In chapter mode the file is named after the chapter, the cover as
+                            ' in the other mode. Two chapters with the same name give the same
+                            ' OutputName.
                             PageName = sChapterName
                         Else
                             PageName = BookName & StringDecryptor.GetString(-1194927944) & Format(iChapterIndex, StringDecryptor.GetString(-1194932047))
@@ -599,7 +604,7 @@ Partial Public Class frmMain
                                 If CheckBox8.Checked Then
                                     If Not File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & StringDecryptor.GetString(-1194932111)) Then
                                         MsgBox(StringDecryptor.GetString(-1194932122), MsgBoxStyle.OkOnly)
-                                        Exit Sub
+                                        Exit Do
                                     Else
                                         If File.Exists(Path.GetTempPath() & StringDecryptor.GetString(-1194932157)) Then File.Delete(Path.GetTempPath() & StringDecryptor.GetString(-1194932157))
                                         ThisPage.Save(Path.GetTempPath() & StringDecryptor.GetString(-1194932157), ImageFormat)
@@ -633,6 +638,7 @@ Partial Public Class frmMain
                         ' on the old bitmap.
                         If CheckBox3.Checked Or CheckBox2.Checked Then
                             ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+                            G2.Dispose()
                             G2 = Graphics.FromImage(ThisPage)
                             If CheckBox1.Checked Then
                                 G2.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
@@ -646,6 +652,7 @@ Partial Public Class frmMain
                         If File.Exists(TextBox3.Text) Then
                             Dim backing_Image As New Bitmap(TextBox3.Text)
                             G2.DrawImage(backing_Image, 0, 0, backing_Image.Width, backing_Image.Height)
+                            backing_Image.Dispose()
                         End If
                         ' bIsPrint marks that a page was just emitted. A chapter marker right
                         ' after it then reads the name instead of emitting an empty page.
@@ -666,7 +673,7 @@ Partial Public Class frmMain
                 i = InStr(1, OutputNam, StringDecryptor.GetString(-1194931760))
                 If i > 0 Then
                     OutputNam = Mid(OutputNam, 1, i) & Format(iChapterIndex, StringDecryptor.GetString(-1194932047))
-                    If Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam) Then
+                    If OutputNam <> Subfolder AndAlso Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam) Then
                         If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) Then
                             If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam) Then
                                 ' Any folder that already has the target name is deleted with its

@@ -9,8 +9,8 @@ Partial Public Class frmMain
     ''' produced.
     ''' </summary>
     Public Function ExtractDOC(ByVal strPath As String) As String
+        Dim AppObject As Object = Nothing
         Try
-            Dim AppObject As Object
             Dim DocObject As Object
             AppObject = CreateObject("Word.Application")
             AppObject.Visible = False
@@ -22,10 +22,13 @@ Partial Public Class frmMain
             If _fileFormat = "UNICODE" Then
                 AppObject.Visible = True
                 DocObject.Close()
+            Else
+                DocObject.close(SaveChanges:=False)
             End If
-            DocObject.close(SaveChanges:=False)
             AppObject.Quit()
         Catch ex As Exception
+            ' Word is quit here too, so a failed call leaves no Word running.
+            If AppObject IsNot Nothing Then AppObject.Quit(SaveChanges:=False)
             Return [String].Empty
         End Try
         GC.Collect()

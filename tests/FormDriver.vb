@@ -27,10 +27,14 @@ Friend Module FormDriver
     End Function
 
     ''' <summary>
-    ''' Clicks the button and runs the action on each dialog that the click opens; returns how
-    ''' many it opened.
+    ''' Clicks the button, or does the user's action, and runs the answer on each dialog that it
+    ''' opens; returns how many it opened.
     ''' </summary>
     Friend Function ClickAnswering(ByVal button As Button, ByVal answer As Action(Of Form)) As Integer
+        Return DoAnswering(AddressOf button.PerformClick, answer)
+    End Function
+
+    Friend Function DoAnswering(ByVal userAction As Action, ByVal answer As Action(Of Form)) As Integer
         Dim answered As New HashSet(Of Form)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
@@ -42,7 +46,7 @@ Friend Module FormDriver
                                End Sub
         timer.Start()
         Try
-            button.PerformClick()
+            userAction()
             Application.DoEvents()
         Finally
             timer.Dispose()

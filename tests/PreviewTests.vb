@@ -198,6 +198,24 @@ Public Class PreviewTests
     End Sub
 
     <Fact>
+    Public Sub ConvertWithoutThePngToolSaysSoAndGivesTheWindowBack()
+        Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728)
+        Try
+            _form.ComboBox2.SelectedIndex = 2
+            Assert.Equal(1, DoAnswering(Sub() _form.CheckBox8.Checked = True, Sub(dialog) dialog.Close()))
+            Assert.Equal(Cursors.Default, _form.Cursor)
+            ' The cover question, then the missing tool in the saving run and in the preview after it.
+            Assert.Equal(3, ClickAnswering(_form.Button1, Sub(dialog) dialog.Close()))
+            Assert.True(_form.Button2.Enabled)
+            Assert.True(_form.GroupBox4.Enabled)
+            Assert.False(_form.ProgressBar1.Visible)
+            Assert.Equal(Cursors.Default, _form.Cursor)
+        Finally
+            If Directory.Exists(desktop) Then Directory.Delete(desktop, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheWindowKeepsItsMinimumSize()
         _form.Size = New Size(500, 400)
         Assert.Equal(New Size(829, 627), _form.Size)
