@@ -301,7 +301,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnOpenTemplateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+    Private Sub OnOpenChaptersClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim fd As New OpenFileDialog
         fd.CheckFileExists = True
         fd.Filter = StringDecryptor.GetString(-1194931238)

@@ -293,7 +293,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnSettingChanged1(ByVal sender As System.Object, _
+    Private Sub OnFontSizeChanged(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles ComboBox4.SelectedIndexChanged
         ' Skipped while ReloadPreview is loading an entry, so loading does not trigger repeated
         ' previews.
@@ -304,7 +304,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnSettingChanged2(ByVal sender As System.Object, _
+    Private Sub OnFontChanged(ByVal sender As System.Object, _
                                  ByVal e As EventArgs) Handles ComboBox5.SelectedIndexChanged
         If _generationInProgress = True Then
             Exit Sub
@@ -313,7 +313,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnSettingChanged3(ByVal sender As System.Object, _
+    Private Sub OnDrawingOptionChanged(ByVal sender As System.Object, _
                                 ByVal e As EventArgs) Handles CheckBox1.CheckedChanged, CheckBox4.CheckedChanged, CheckBox5.CheckedChanged, CheckBox6.CheckedChanged, CheckBox7.CheckedChanged, CheckBox8.CheckedChanged
         If _generationInProgress = True Then
             Exit Sub
@@ -322,7 +322,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnLetterCheckedChanged(ByVal sender As System.Object, _
+    Private Sub OnRotate90CheckedChanged(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles CheckBox3.CheckedChanged
         ' Unchecking the other box raises its handler, which exits on _isConverting, so the
         ' preview is generated only once. Checking one box clears the other; unchecking a box
@@ -345,7 +345,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         _isConverting = False
     End Sub
 
-    Private Sub OnA4CheckedChanged(ByVal sender As System.Object, _
+    Private Sub OnRotate270CheckedChanged(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles CheckBox2.CheckedChanged
         If _isConverting = True Then
             Exit Sub
@@ -447,7 +447,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnMarginLeftChanged(ByVal sender As System.Object, _
+    Private Sub OnWidthChanged(ByVal sender As System.Object, _
                  ByVal e As EventArgs) Handles TextBox2.TextChanged
         ' Val returns 0 for empty or non-numeric text, so "" or "abc" is rewritten as "0". "12abc"
         ' stays unchanged, because Val reads 12. The preview is regenerated only when
@@ -463,7 +463,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnMarginTopChanged(ByVal sender As System.Object, _
+    Private Sub OnHeightChanged(ByVal sender As System.Object, _
              ByVal e As EventArgs) Handles TextBox1.TextChanged
         If Val(TextBox1.Text) = 0 Then
             TextBox1.Text = "0"

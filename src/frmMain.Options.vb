@@ -41,7 +41,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Sub OnPanelVisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
+    Private Sub OnEncodingChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         If Not Panel1.Visible Then
             Return
         End If
@@ -53,15 +53,15 @@ Partial Public Class frmMain
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnTitleTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.KeyPress
+    Private Sub OnHeightKeyPress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.KeyPress
         _hasTitleEdits = True
     End Sub
 
-    Private Sub OnAuthorTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.KeyPress
+    Private Sub OnWidthKeyPress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.KeyPress
         _hasTitleEdits = True
     End Sub
 
-    Private Sub OnOptionChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
+    Private Sub OnPagesPerFolderChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         _autoGenerateEnabled = True
     End Sub
 
@@ -72,7 +72,7 @@ Partial Public Class frmMain
         GenerateEbook(True)
     End Sub
 
-    Private Sub OnEditSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+    Private Sub OnEditTextClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' The dialog opens with the last saved text, and the pages are redrawn after it closes,
         ' whatever the result.
         ShowLibrary.libPath.Text = AppStrings.SavedDocumentText
@@ -84,7 +84,7 @@ Partial Public Class frmMain
     ''' Enforces a minimum of 829 by 627 pixels. Resizing here raises Resize again, which then
     ''' passes the checks.
     ''' </summary>
-    Private Sub OnLoadEnforceMinSize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OnResizeEnforceMinSize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If Width < 829 Then Width = 829
         If Height < 627 Then Height = 627
         GenerateEbook(True)
@@ -111,7 +111,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnRunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label11.Click, PictureBox2.Click
+    Private Sub OnWebLinkClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label11.Click, PictureBox2.Click
         RunProgram(StringDecryptor.GetString(-1194932568))
     End Sub
 
