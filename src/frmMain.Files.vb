@@ -281,9 +281,9 @@ Partial Public Class frmMain
                 blnCanConvert = True
             Case StringDecryptor.GetString(-1194931226)
                 blnCanConvert = True
-            ' This type is accepted only after _isTemplateChanged has been set.
+            ' This type is accepted only after _isWordInstalled has been set.
             Case StringDecryptor.GetString(-1194931220)
-                If _isTemplateChanged Then blnCanConvert = True
+                If _isWordInstalled Then blnCanConvert = True
             Case Else
                 blnCanConvert = False
         End Select
@@ -295,7 +295,7 @@ Partial Public Class frmMain
 
         _sourcePath = Filename
         ' Saved text from the previous document is cleared before conversion. Unlike the open
-        ' dialog path, a drop does not set _coverLoadPending.
+        ' dialog path, a drop does not set _chapterMode.
         AppStrings.SavedDocumentText = String.Empty
         OpenLoadedBook()
 
@@ -310,7 +310,7 @@ Partial Public Class frmMain
         If fd.FileName = String.Empty Then Exit Sub
         _sourcePath = fd.FileName
         AppStrings.SavedDocumentText = String.Empty
-        _coverLoadPending = True
+        _chapterMode = True
         OpenLoadedBook()
     End Sub
 
@@ -338,8 +338,8 @@ Partial Public Class frmMain
 
     Private Sub OnVisibleGenerate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Exit Sub
-        ' Skips the call while a generation is running, so this event cannot start a second one.
-        If _generationInProgress Then Exit Sub
+        ' Skips the call while a template is loading, so this event cannot start a second preview.
+        If _loadingTemplate Then Exit Sub
         ' Unlike OnShownGenerate, this handler clears the saved text before generating.
         AppStrings.SavedDocumentText = String.Empty
         GenerateEbook(True)
@@ -382,7 +382,7 @@ Partial Public Class frmMain
 
     Private Sub OnShownGenerate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If Not Me.Visible Then Exit Sub
-        If _generationInProgress Then Exit Sub
+        If _loadingTemplate Then Exit Sub
         GenerateEbook(True)
     End Sub
 

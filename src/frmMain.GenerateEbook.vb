@@ -69,8 +69,8 @@ Partial Public Class frmMain
             End If
         End If
 
-        _hasTitleEdits = False
-        _autoGenerateEnabled = False
+        _sizeTyped = False
+        _pagesPerFolderChanged = False
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -90,9 +90,9 @@ Partial Public Class frmMain
         End If
 
         If Preview = False Then
-            _currentPage = -1
-            ReDim _fileNames(0)
-            _jpegQuality = 0
+            _lastGroupFolder = -1
+            ReDim _groupFolders(0)
+            _savedPageCount = 0
         End If
 
         If Preview = False Then Button1.Text = StringDecryptor.GetString(-1194932015)
@@ -107,7 +107,7 @@ Partial Public Class frmMain
         End If
 
         ' In chapter mode the last ComboBox3 entry is always selected.
-        If _coverLoadPending Then
+        If _chapterMode Then
             ComboBox3.SelectedIndex = ComboBox3.Items.Count - 1
         End If
 
@@ -201,7 +201,7 @@ Partial Public Class frmMain
         ' The text is read only while the cache is empty. Later runs reuse it, so settings can
         ' change without reading the file again.
         If AppStrings.SavedDocumentText = String.Empty Then
-            If _coverLoadPending = False Then
+            If _chapterMode = False Then
                 Select Case Extension.ToUpper
                     Case StringDecryptor.GetString(-1194931695)
                         AppStrings.SavedDocumentText = ReadTextFile(_sourcePath)
@@ -222,7 +222,7 @@ Partial Public Class frmMain
                     Case StringDecryptor.GetString(-1194931220)
                         ' If the flag is off the text stays empty. The whole pagination block is
                         ' then skipped and only the cursor and controls are restored.
-                        If _isTemplateChanged Then
+                        If _isWordInstalled Then
                             AppStrings.SavedDocumentText = ExtractDOC(_sourcePath)
                         End If
                     Case Else
@@ -255,10 +255,10 @@ Partial Public Class frmMain
                             IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder)
                         End If
                         If Preview = False Then
-                            ' _fileNames records each group folder made in this mode.
-                            _currentPage += 1
-                            ReDim Preserve _fileNames(_currentPage)
-                            _fileNames(_currentPage) = BookName & StringDecryptor.GetString(-1194927944) & Subfolder
+                            ' _groupFolders records each group folder made in this mode.
+                            _lastGroupFolder += 1
+                            ReDim Preserve _groupFolders(_lastGroupFolder)
+                            _groupFolders(_lastGroupFolder) = BookName & StringDecryptor.GetString(-1194927944) & Subfolder
                         End If
                     Else
                         If Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & Subfolder) Then
@@ -285,7 +285,7 @@ Partial Public Class frmMain
                 ' pass only flushes it. The next pass, with bIsPrint set by the emit, reads the
                 ' chapter name. The check on l > 2 keeps a marker at the very start from emitting
                 ' an empty page.
-                If Mid(AppStrings.SavedDocumentText, l, 2) = StringDecryptor.GetString(-1194932034) And _coverLoadPending Then
+                If Mid(AppStrings.SavedDocumentText, l, 2) = StringDecryptor.GetString(-1194932034) And _chapterMode Then
                     If bFireBreak = False And l > 2 And bIsPrint = False Then
                         bFireBreak = True
                         bIsPageBreak = True
@@ -314,7 +314,7 @@ Partial Public Class frmMain
 
                 ' This 13-character marker forces a page break and is consumed, outside chapter
                 ' mode only.
-                If Mid(SourceUPPER, l, 13) = StringDecryptor.GetString(-1194932052) And _coverLoadPending = False Then
+                If Mid(SourceUPPER, l, 13) = StringDecryptor.GetString(-1194932052) And _chapterMode = False Then
                     bIsPageBreak = True
                     l += 13
                     bFireBreak = True
@@ -388,7 +388,7 @@ Partial Public Class frmMain
                     ' And binds tighter than Or. In chapter mode a full page does not emit, so
                     ' each image ends only at a chapter marker, a forced break or the end of the
                     ' text.
-                    If j > PageHeight And Not _coverLoadPending Or l > Len(AppStrings.SavedDocumentText) Or bFireBreak Then  'print bitmap
+                    If j > PageHeight And Not _chapterMode Or l > Len(AppStrings.SavedDocumentText) Or bFireBreak Then  'print bitmap
 
                         ' iChapterIndex counts emitted images, the cover included. It numbers the
                         ' files and the stamp in the corner.
@@ -519,10 +519,11 @@ Partial Public Class frmMain
                             Exit Sub
                         End If
 
-                        ' _isLoaded stops the run after the first rendered page, without saving,
-                        ' and clears itself. The final folder renaming and Beep still run.
-                        If _isLoaded Then
-                            _isLoaded = False
+                        ' _stopRequested, set by a click on Convert during the run, stops it before
+                        ' this page is saved, and clears itself. The final folder renaming and Beep
+                        ' still run.
+                        If _stopRequested Then
+                            _stopRequested = False
                             Exit Do
                         End If
 
@@ -551,9 +552,9 @@ Partial Public Class frmMain
                                         IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder)
                                     End If
                                     If Preview = False Then
-                                        _currentPage += 1
-                                        ReDim Preserve _fileNames(_currentPage)
-                                        _fileNames(_currentPage) = BookName & StringDecryptor.GetString(-1194927944) & Subfolder
+                                        _lastGroupFolder += 1
+                                        ReDim Preserve _groupFolders(_lastGroupFolder)
+                                        _groupFolders(_lastGroupFolder) = BookName & StringDecryptor.GetString(-1194927944) & Subfolder
                                     End If
                                 Else
                                     If Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & Subfolder) Then
@@ -565,7 +566,7 @@ Partial Public Class frmMain
 
                         End If
 
-                        If _coverLoadPending And Not (iChapterIndex = 1 And BookCover <> String.Empty) Then
+                        If _chapterMode And Not (iChapterIndex = 1 And BookCover <> String.Empty) Then
                             ' In chapter mode the file is named after the chapter, the cover as
                             ' in the other mode. Two chapters with the same name give the same
                             ' OutputName.
@@ -626,9 +627,9 @@ Partial Public Class frmMain
                             End If
                         End If
 
-                        ' _jpegQuality is increased once per saved image. It is reset to 0 at the
+                        ' _savedPageCount is increased once per saved image. It is reset to 0 at the
                         ' start of a saving run.
-                        _jpegQuality += 1
+                        _savedPageCount += 1
                         If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) AndAlso ComboBox2.SelectedItem = StringDecryptor.GetString(-1194926698) Then
                             PatchEmbeddedHeader(OutputName)
                         End If
@@ -681,7 +682,7 @@ Partial Public Class frmMain
                                 IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam, True)
                             End If
                             IO.Directory.Move(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam)
-                            If Preview = False Then _fileNames(_currentPage) = BookName & StringDecryptor.GetString(-1194927944) & OutputNam
+                            If Preview = False Then _groupFolders(_lastGroupFolder) = BookName & StringDecryptor.GetString(-1194927944) & OutputNam
                         Else
                             If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam) Then
                                 IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam, True)

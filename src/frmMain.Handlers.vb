@@ -172,7 +172,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ' Settings must be loaded before the tables "font" and "char1" are read further down.
         BookDataStore.ReadSettings()
 
-        _isTemplateChanged = IsWordInstalled()
+        _isWordInstalled = IsWordInstalled()
 
         CheckBox3.Text = CheckBox3.Text & Chr(176)
         CheckBox2.Text = CheckBox2.Text & Chr(176)
@@ -275,17 +275,17 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         SaveCurrentEntry()
         ' While the flag is set, change handlers raised by LoadSelectedEntry return early, so the
         ' preview is generated once, at the end.
-        _generationInProgress = True
+        _loadingTemplate = True
         LoadSelectedEntry()
         GenerateEbook(True)
-        _generationInProgress = False
+        _loadingTemplate = False
     End Sub
 
     Private Sub SaveFiles_Click(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles Button1.Click
-        ' While the wait cursor is shown, a click only sets _isLoaded and does nothing else.
+        ' While the wait cursor is shown, a click only sets _stopRequested and does nothing else.
         If Cursor = Cursors.WaitCursor Then
-            _isLoaded = True
+            _stopRequested = True
             Exit Sub
         End If
 
@@ -297,7 +297,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
                                ByVal e As EventArgs) Handles ComboBox4.SelectedIndexChanged
         ' Skipped while ReloadPreview is loading an entry, so loading does not trigger repeated
         ' previews.
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 
@@ -306,7 +306,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnFontChanged(ByVal sender As System.Object, _
                                  ByVal e As EventArgs) Handles ComboBox5.SelectedIndexChanged
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 
@@ -315,7 +315,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnDrawingOptionChanged(ByVal sender As System.Object, _
                                 ByVal e As EventArgs) Handles CheckBox1.CheckedChanged, CheckBox4.CheckedChanged, CheckBox5.CheckedChanged, CheckBox6.CheckedChanged, CheckBox7.CheckedChanged, CheckBox8.CheckedChanged
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 
@@ -324,44 +324,44 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnRotate90CheckedChanged(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles CheckBox3.CheckedChanged
-        ' Unchecking the other box raises its handler, which exits on _isConverting, so the
+        ' Unchecking the other box raises its handler, which exits on _updatingRotation, so the
         ' preview is generated only once. Checking one box clears the other; unchecking a box
         ' leaves the other unchanged.
-        If _isConverting = True Then
+        If _updatingRotation = True Then
             Exit Sub
         End If
 
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 
 
         If CheckBox3.Checked = True Then
-            _isConverting = True
+            _updatingRotation = True
             CheckBox2.Checked = False
         End If
 
         GenerateEbook(True)
-        _isConverting = False
+        _updatingRotation = False
     End Sub
 
     Private Sub OnRotate270CheckedChanged(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles CheckBox2.CheckedChanged
-        If _isConverting = True Then
+        If _updatingRotation = True Then
             Exit Sub
         End If
 
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 
         If CheckBox2.Checked = True Then
-            _isConverting = True
+            _updatingRotation = True
             CheckBox3.Checked = False
         End If
 
         GenerateEbook(True)
-        _isConverting = False
+        _updatingRotation = False
     End Sub
     Private Sub OnOpenFileClick(ByVal sender As System.Object, _
                                ByVal e As EventArgs) Handles Button2.Click
@@ -369,7 +369,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         OpenFileDialog.CheckFileExists = True
 
         ' The .doc and .eml filters are offered only when IsWordInstalled returned True at load.
-        If _isTemplateChanged Then
+        If _isWordInstalled Then
             OpenFileDialog.Filter = "Microsoft Word (*.doc)|*.doc|E-Mails|*.eml|RTF|*.rtf|TXT|*.txt|HTML|*.htm; *.html|All Files|*.*"
         Else
             OpenFileDialog.Filter = "RTF|*.rtf|TXT|*.txt|HTML|*.htm; *.html|All Files|*.*"
@@ -385,7 +385,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         AppStrings.SavedDocumentText = String.Empty
 
         _sourcePath = OpenFileDialog.FileName 'Name and Location
-        _coverLoadPending = False
+        _chapterMode = False
 
         OpenLoadedBook()
     End Sub
@@ -451,12 +451,12 @@ ByVal e As System.EventArgs) Handles MyBase.Load
                  ByVal e As EventArgs) Handles TextBox2.TextChanged
         ' Val returns 0 for empty or non-numeric text, so "" or "abc" is rewritten as "0". "12abc"
         ' stays unchanged, because Val reads 12. The preview is regenerated only when
-        ' _hasTitleEdits is True.
+        ' _sizeTyped is True.
         If Val(TextBox2.Text) = 0 Then
             TextBox2.Text = "0"
         End If
 
-        If _hasTitleEdits = False Then
+        If _sizeTyped = False Then
             Exit Sub
         End If
 
@@ -469,7 +469,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             TextBox1.Text = "0"
         End If
 
-        If _hasTitleEdits = False Then
+        If _sizeTyped = False Then
             Exit Sub
         End If
 
@@ -478,7 +478,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnFileTypeChanged(ByVal sender As System.Object, _
                           ByVal e As EventArgs) Handles ComboBox2.SelectedIndexChanged
-        If _generationInProgress = True Then
+        If _loadingTemplate = True Then
             Exit Sub
         End If
 

@@ -45,8 +45,8 @@ Partial Public Class frmMain
         If Not Panel1.Visible Then
             Return
         End If
-        ' Skips the redraw while a generation is already running.
-        If _generationInProgress Then
+        ' Skips the redraw while a template is loading.
+        If _loadingTemplate Then
             Return
         End If
         AppStrings.SavedDocumentText = [String].Empty
@@ -54,19 +54,19 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnHeightKeyPress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.KeyPress
-        _hasTitleEdits = True
+        _sizeTyped = True
     End Sub
 
     Private Sub OnWidthKeyPress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.KeyPress
-        _hasTitleEdits = True
+        _sizeTyped = True
     End Sub
 
     Private Sub OnPagesPerFolderChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
-        _autoGenerateEnabled = True
+        _pagesPerFolderChanged = True
     End Sub
 
     Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged, TrackBar1.Scroll
-        If _generationInProgress Then
+        If _loadingTemplate Then
             Return
         End If
         GenerateEbook(True)
@@ -98,13 +98,13 @@ Partial Public Class frmMain
         TextBox6.Text = Val(TextBox6.Text)
         TextBox4.Text = Val(TextBox4.Text)
         ' Redraws only after a layout change has set the flag. Nothing here clears it.
-        If _autoRegenerate Then
+        If _marginsChanged Then
             GenerateEbook(True)
         End If
     End Sub
 
     Private Sub OnLayoutChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged, TextBox5.TextChanged, TextBox6.TextChanged, TextBox7.TextChanged
-        _autoRegenerate = True
+        _marginsChanged = True
     End Sub
 
     Private Sub OnPlaceholderClick(ByVal sender As System.Object, ByVal e As System.EventArgs)

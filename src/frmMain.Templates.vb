@@ -31,8 +31,8 @@ Partial Public Class frmMain
     ''' Writes the template controls into the row of the model shown so far.
     ''' </summary>
     Private Sub SaveCurrentEntry()
-        If _selectedName Is Nothing Then Exit Sub
-        Dim row As DataRow = FindTemplate(_selectedName)
+        If _selectedPlayer Is Nothing Then Exit Sub
+        Dim row As DataRow = FindTemplate(_selectedPlayer)
         row.Item("width") = TextBox2.Text
         row.Item("height") = TextBox1.Text
         row.Item("imagetype") = ComboBox2.SelectedIndex
@@ -56,9 +56,9 @@ Partial Public Class frmMain
             ComboBox5.SelectedIndex = Math.Max(ComboBox5.Items.IndexOf(row.Item("fontname")), 0)
         End If
         ComboBox4.SelectedItem = CInt(row.Item("fontsize"))
-        _selectedName = ComboBox1.SelectedItem
+        _selectedPlayer = ComboBox1.SelectedItem
         BookDataStore.BookData.Tables("char1").Rows(0).Item("name") = ComboBox6.SelectedItem
-        BookDataStore.BookData.Tables("char1").Rows(0).Item("player") = _selectedName
+        BookDataStore.BookData.Tables("char1").Rows(0).Item("player") = _selectedPlayer
     End Sub
 
 End Class

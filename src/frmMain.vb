@@ -26,23 +26,23 @@ Partial Public Class frmMain
 
 #Region " Synchronize Screen And Preview "
     ''' <summary>
-    ''' These fields start as Nothing, 0 or False until code sets them. _fileNames stays Nothing,
+    ''' These fields start as Nothing, 0 or False until code sets them. _groupFolders stays Nothing,
     ''' not an empty array, so check it before indexing or reading Length.
     ''' </summary>
-    Private _fileNames() As String
-    Private _currentPage As Integer
-    Private _isConverting As Boolean
+    Private _groupFolders() As String
+    Private _lastGroupFolder As Integer
+    Private _updatingRotation As Boolean
     Private _sourcePath As String
-    Private _isLoaded As Boolean
-    Private _coverLoadPending As Boolean
-    Private _selectedName As String
-    Private _jpegQuality As Integer
-    Private _isTemplateChanged As Boolean
-    Private _generationInProgress As Boolean
+    Private _stopRequested As Boolean
+    Private _chapterMode As Boolean
+    Private _selectedPlayer As String
+    Private _savedPageCount As Integer
+    Private _isWordInstalled As Boolean
+    Private _loadingTemplate As Boolean
     Private _fileFormat As String
-    Private _hasTitleEdits As Boolean
-    Private _autoGenerateEnabled As Boolean
-    Private _autoRegenerate As Boolean
+    Private _sizeTyped As Boolean
+    Private _pagesPerFolderChanged As Boolean
+    Private _marginsChanged As Boolean
 
 #End Region
 
