@@ -99,7 +99,7 @@ Partial Public Class frmMain
         If Preview = False Then ProgressBar1.Visible = True
         If Preview = False Then
             ' In the ComboBox1 mode with grouping, Button3 stays disabled for the whole run.
-            If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) And Not ComboBox3.SelectedItem = AppStrings.PrimaryText Then
+            If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) And Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
                 Button3.Enabled = False
             Else
                 Button3.Enabled = True
@@ -129,7 +129,7 @@ Partial Public Class frmMain
         If Preview = False Then
             ' The book folder is created unless pages go to grouped folders in the ComboBox1 mode.
             ' Those folders sit beside the book folder, not inside it.
-            If (Not ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030)) Or (ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) And ComboBox3.SelectedItem = AppStrings.PrimaryText) Then
+            If (Not ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030)) Or (ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) And ComboBox3.SelectedItem = AppStrings.AllInOneFolderText) Then
                 If Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName) Then
                     IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName)
                 End If
@@ -244,7 +244,7 @@ Partial Public Class frmMain
 
             'save to file
             If Preview = False Then
-                If Not ComboBox3.SelectedItem = AppStrings.PrimaryText Then
+                If Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
                     ' The first group folder name is built from the group size N.
                     Subfolder = StringDecryptor.GetString(-1194932027) & Format(CInt(ComboBox3.SelectedItem), StringDecryptor.GetString(-1194932047))
 
@@ -537,7 +537,7 @@ Partial Public Class frmMain
                             End If
                         End If
 
-                        If Not ComboBox3.SelectedItem = AppStrings.PrimaryText Then
+                        If Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
                             ' totalGeneratedPics counts images in the current group folder. When
                             ' it passes N, a new folder is named from iChapterIndex to
                             ' iChapterIndex + N - 1. With N = 50, page 51 opens a folder numbered
@@ -575,7 +575,7 @@ Partial Public Class frmMain
                             PageName = BookName & StringDecryptor.GetString(-1194927944) & Format(iChapterIndex, StringDecryptor.GetString(-1194932047))
                         End If
 
-                        If ComboBox3.SelectedItem = AppStrings.PrimaryText Then
+                        If ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
                             Dim FormatArguments As Object() = New Object() {ComboBox2.SelectedItem}
                             Dim CopyBack As Boolean() = New Boolean() {True}
                             ' This late-bound call into the Strings module gets the file extension
@@ -669,7 +669,7 @@ Partial Public Class frmMain
             ' The last group folder is renamed so its range ends at the last page. With N = 50 and
             ' 120 pages, the folder for 101 to 150 becomes 101 to 120. Mid keeps everything up to
             ' and including the separator.
-            If Not ComboBox3.SelectedItem = AppStrings.PrimaryText Then
+            If Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
                 Dim OutputNam As String = Subfolder
                 i = InStr(1, OutputNam, StringDecryptor.GetString(-1194931760))
                 If i > 0 Then
@@ -711,7 +711,7 @@ Partial Public Class frmMain
             ProgressBar1.Visible = False
             CheckBox1.Enabled = True
             Button5.Enabled = True
-            Button1.Text = AppStrings.SecondaryText
+            Button1.Text = AppStrings.ConvertButtonText
             Label11.Visible = True
         End If
 

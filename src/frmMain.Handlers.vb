@@ -13,11 +13,11 @@ Partial Public Class frmMain
         Dim autoReader As StreamReader
         Dim autoContent As String
 
-        ' The first entry of this list is AppStrings.TertiaryText, added in frmMain_Load. Any
-        ' other entry is an encoding name from Encoding.GetEncodings and is used directly.
-        ' TertiaryText must not change after load, or this comparison stops matching the list
-        ' entry.
-        If Not ComboBox7.SelectedItem = AppStrings.TertiaryText Then
+        ' The first entry of this list is AppStrings.AutomaticEncodingText, added in frmMain_Load.
+        ' Any other entry is an encoding name from Encoding.GetEncodings and is used directly.
+        ' AutomaticEncodingText must not change after load, or this comparison stops matching the
+        ' list entry.
+        If Not ComboBox7.SelectedItem = AppStrings.AutomaticEncodingText Then
             readEncoding = System.Text.Encoding.GetEncoding(ComboBox7.SelectedItem)
             reader = New StreamReader(filename, readEncoding)
             Try
@@ -162,12 +162,12 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ' The German texts must be set before the pages-per-folder and encoding lists below are
         ' filled, because those lists add these values.
         If Mid(strCulture.ToLower, 1, 2) = "de" Then
-            AppStrings.PrimaryText = StringDecryptor.GetString(-1194929722)
-            AppStrings.SecondaryText = StringDecryptor.GetString(-1194929742)
-            AppStrings.TertiaryText = StringDecryptor.GetString(-1194929748)
+            AppStrings.AllInOneFolderText = StringDecryptor.GetString(-1194929722)
+            AppStrings.ConvertButtonText = StringDecryptor.GetString(-1194929742)
+            AppStrings.AutomaticEncodingText = StringDecryptor.GetString(-1194929748)
         End If
 
-        Label11.Text = AppStrings.QuaternaryText
+        Label11.Text = AppStrings.WebLinkText
 
         ' Settings must be loaded before the tables "font" and "char1" are read further down.
         BookDataStore.ReadSettings()
@@ -216,7 +216,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ComboBox3.Items.Add("225")
         ComboBox3.Items.Add("250")
         ComboBox3.Items.Add("275")
-        ComboBox3.Items.Add(AppStrings.PrimaryText)
+        ComboBox3.Items.Add(AppStrings.AllInOneFolderText)
         ComboBox3.SelectedIndex = 1
 
         ComboBox2.Items.Add(StringDecryptor.GetString(-1194926698))
@@ -255,7 +255,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The automatic entry goes first so that index 0 selects it. The encoding names follow in
         ' sorted order.
-        ComboBox7.Items.Add(AppStrings.TertiaryText)
+        ComboBox7.Items.Add(AppStrings.AutomaticEncodingText)
         'Encodings, Codepages..
         Dim EncInfo() As System.Text.EncodingInfo = System.Text.Encoding.GetEncodings
         Dim objAry(EncInfo.Length - 1) As Object
