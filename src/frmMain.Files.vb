@@ -10,7 +10,7 @@ Partial Public Class frmMain
         Dim strHTM As String
         Dim arrInputText() As String = Nothing
         Dim strHTMFileName As String = String.Empty
-        Dim longFileSize As Integer
+        Dim largestSize As Integer
         Dim strLongestHTM As String = String.Empty
 
         If Not File.Exists(AppDomain.CurrentDomain.BaseDirectory & StringDecryptor.GetString(-1194930744)) Then
@@ -82,11 +82,11 @@ Partial Public Class frmMain
         If strLongestHTM = String.Empty Then
             Dim strHTMFile As String = String.Empty
             For Each f As String In My.Computer.FileSystem.GetFiles(Path.GetTempPath & StringDecryptor.GetString(-1194930786), FileIO.SearchOption.SearchTopLevelOnly, New String() {StringDecryptor.GetString(-1194930942)})
-                ' longFileSize starts at 0, so an empty file is never chosen. On equal sizes the
+                ' largestSize starts at 0, so an empty file is never chosen. On equal sizes the
                 ' first file found is kept.
-                If My.Computer.FileSystem.GetFileInfo(f).Length > longFileSize Then
+                If My.Computer.FileSystem.GetFileInfo(f).Length > largestSize Then
                     strHTMFile = f
-                    longFileSize = CInt(My.Computer.FileSystem.GetFileInfo(f).Length)
+                    largestSize = CInt(My.Computer.FileSystem.GetFileInfo(f).Length)
                 End If
             Next
 

@@ -13,21 +13,21 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub GenerateEbook(Optional ByVal Preview As Boolean = False)
         Dim BookCover As String
-        Dim totalGeneratedPics As Integer
+        Dim picsInFolder As Integer
         Dim bShowCover As Boolean
         Dim ImageFormat As ImageFormat
         Dim sChapterName As String
-        Dim bIsPrint As Boolean
+        Dim bPagePrinted As Boolean
         Dim i, p As Integer
         Dim BookName As String
         Dim BottomMargin, j As Integer
-        Dim bIsPageBreak As Boolean
+        Dim bEndOfLine As Boolean
         Dim Extension As String
-        Dim iChapterIndex As Integer
-        Dim bFireBreak As Boolean
+        Dim iPageNumber As Integer
+        Dim bPageBreak As Boolean
         Dim G2 As Graphics
-        Dim bNeedPrint As Boolean
-        Dim LeftMargin, PageHeight As Integer
+        Dim bBlankLine As Boolean
+        Dim LeftMargin, LinesPerPage As Integer
         Dim f As Font
         Dim fs As FontStyle
         Dim ThisPage As Bitmap
@@ -35,8 +35,8 @@ Partial Public Class frmMain
         Dim FontBrush As Brush
         Dim l As Integer = 1
         j = 1
-        iChapterIndex = 0
-        Dim RightMargin, PageWidth, PageHeightConst As Integer
+        iPageNumber = 0
+        Dim RightMargin, PageWidth, PageHeight As Integer
         Dim Subfolder As String
         Dim TextLine As String = String.Empty
         Dim TopMargin As Integer = 8
@@ -45,7 +45,7 @@ Partial Public Class frmMain
         BottomMargin = 8
         Subfolder = String.Empty
         Extension = String.Empty
-        bFireBreak = False
+        bPageBreak = False
 
         ' This returns before the cursor or any control is changed, so nothing needs restoring.
         If Not IO.File.Exists(_sourcePath) Then Exit Sub
@@ -141,10 +141,10 @@ Partial Public Class frmMain
         ' page is drawn 600x800 and then turned to 800x600.
         If CheckBox3.Checked Or CheckBox2.Checked Then
             PageWidth = CInt(TextBox1.Text)
-            PageHeightConst = CInt(TextBox2.Text)
+            PageHeight = CInt(TextBox2.Text)
         Else
             PageWidth = CInt(TextBox2.Text)
-            PageHeightConst = CInt(TextBox1.Text)
+            PageHeight = CInt(TextBox1.Text)
         End If
 
         ' CheckBox5 swaps the background and text colours.
@@ -170,7 +170,7 @@ Partial Public Class frmMain
         RightMargin = Val(TextBox4.Text)
         BottomMargin = Val(TextBox5.Text)
 
-        ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        ThisPage = New Bitmap(PageWidth, PageHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         G2 = Graphics.FromImage(ThisPage)
         If CheckBox1.Checked Then
             G2.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
@@ -184,18 +184,18 @@ Partial Public Class frmMain
             fs = ChooseFontStyle(ComboBox5.SelectedItem.ToString)
             f = New Font(ComboBox5.SelectedItem.ToString, CSng(ComboBox4.SelectedItem), fs)
         End If
-        ' PageHeight is a count of lines, not pixels, truncated by Fix. For example, 800 - 8 - 8 =
+        ' LinesPerPage is a count of lines, not pixels, truncated by Fix. For example, 800 - 8 - 8 =
         ' 784 and a measured line height of 19 gives 41.26, so 41 lines.
-        PageHeight = Fix((PageHeightConst - TopMargin - BottomMargin) / TextRenderer.MeasureText(StringDecryptor.GetString(-1194932003), f).Height)
+        LinesPerPage = Fix((PageHeight - TopMargin - BottomMargin) / TextRenderer.MeasureText(StringDecryptor.GetString(-1194932003), f).Height)
 
         G2.Clear(ImageColor)
 
         ' The background image is drawn at its own size from the top-left corner and is not scaled
         ' to the page.
         If File.Exists(TextBox3.Text) Then
-            Dim m_Image As New Bitmap(TextBox3.Text)
-            G2.DrawImage(m_Image, 0, 0, m_Image.Width, m_Image.Height)
-            m_Image.Dispose()
+            Dim BackImage As New Bitmap(TextBox3.Text)
+            G2.DrawImage(BackImage, 0, 0, BackImage.Width, BackImage.Height)
+            BackImage.Dispose()
         End If
 
         ' The text is read only while the cache is empty. Later runs reuse it, so settings can
@@ -271,26 +271,26 @@ Partial Public Class frmMain
             ''''''''''''''''BEGIN PAGINATION PROCESS''''''''''''''''''''''''
 
             Do
-                bIsPageBreak = False
-                bNeedPrint = False
+                bEndOfLine = False
+                bBlankLine = False
                 ' While a cover is pending, every pass forces an empty line and a page emit
                 ' without consuming text. The cover becomes the first image and the text starts on
                 ' the next one.
                 If bShowCover Then
-                    bFireBreak = True
-                    bIsPageBreak = True
+                    bPageBreak = True
+                    bEndOfLine = True
                 End If
 
                 ' This is a chapter marker. If the current page already has content, the first
-                ' pass only flushes it. The next pass, with bIsPrint set by the emit, reads the
+                ' pass only flushes it. The next pass, with bPagePrinted set by the emit, reads the
                 ' chapter name. The check on l > 2 keeps a marker at the very start from emitting
                 ' an empty page.
                 If Mid(AppStrings.SavedDocumentText, l, 2) = StringDecryptor.GetString(-1194932034) And _chapterMode Then
-                    If bFireBreak = False And l > 2 And bIsPrint = False Then
-                        bFireBreak = True
-                        bIsPageBreak = True
+                    If bPageBreak = False And l > 2 And bPagePrinted = False Then
+                        bPageBreak = True
+                        bEndOfLine = True
                     Else
-                        bIsPrint = False
+                        bPagePrinted = False
                         ' The name runs from just after the opening marker to the closing marker.
                         ' l then skips the closing marker and at most one of each break character,
                         ' in that order. If there is no closing marker, l and sChapterName keep
@@ -315,24 +315,24 @@ Partial Public Class frmMain
                 ' This 13-character marker forces a page break and is consumed, outside chapter
                 ' mode only.
                 If Mid(SourceUPPER, l, 13) = StringDecryptor.GetString(-1194932052) And _chapterMode = False Then
-                    bIsPageBreak = True
+                    bEndOfLine = True
                     l += 13
-                    bFireBreak = True
+                    bPageBreak = True
                 End If
 
-                If bFireBreak = False Then
+                If bPageBreak = False Then
                     ' With CheckBox6 on, a break character that follows another break ends the
-                    ' line and leaves a blank line (bNeedPrint). A lone break becomes a single
+                    ' line and leaves a blank line (bBlankLine). A lone break becomes a single
                     ' separator, so wrapped lines rejoin. With CheckBox6 off, every such break
                     ' ends the line.
                     If Mid(AppStrings.SavedDocumentText, l, 1) = StringDecryptor.GetString(-1194929479) Then
                         If l > 1 Then
                             If (Mid(AppStrings.SavedDocumentText, l - 1, 1) = StringDecryptor.GetString(-1194929479) Or Mid(AppStrings.SavedDocumentText, l - 1, 1) = StringDecryptor.GetString(-1194929503)) And CheckBox6.Checked Then
-                                bIsPageBreak = True
-                                bNeedPrint = True
+                                bEndOfLine = True
+                                bBlankLine = True
                                 l += 1
                             ElseIf CheckBox6.Checked = False Then
-                                bIsPageBreak = True
+                                bEndOfLine = True
                                 l += 1
                             Else
                                 If Len(TextLine) > 0 Then
@@ -355,10 +355,10 @@ Partial Public Class frmMain
                             l -= (Len(TextLine) - i)
                             TextLine = Mid(TextLine, 1, i - 1)
                         End If
-                        bIsPageBreak = True
+                        bEndOfLine = True
                     End If
 
-                    If bIsPageBreak = False Then
+                    If bEndOfLine = False Then
                         ' Break characters are never stored in TextLine. A separator at the start
                         ' of an empty line is dropped.
                         If Not (Mid(AppStrings.SavedDocumentText, l, 1) = StringDecryptor.GetString(-1194929503)) And Not (Mid(AppStrings.SavedDocumentText, l, 1) = StringDecryptor.GetString(-1194929479)) Then
@@ -368,9 +368,9 @@ Partial Public Class frmMain
                     End If
                 End If
 
-                ' Lines past PageHeight are counted but not drawn.
-                If bIsPageBreak Or l > Len(AppStrings.SavedDocumentText) Then
-                    If j <= PageHeight Then
+                ' Lines past LinesPerPage are counted but not drawn.
+                If bEndOfLine Or l > Len(AppStrings.SavedDocumentText) Then
+                    If j <= LinesPerPage Then
                         If CheckBox7.Checked = False Then
                             G2.DrawString(TextLine, f, FontBrush, LeftMargin, f.Height * (j - 1) + TopMargin)
                         Else
@@ -378,7 +378,7 @@ Partial Public Class frmMain
                             G2.DrawString(TextLine, f, FontBrush, PageWidth - RightMargin / 2 - TextRenderer.MeasureText(TextLine, f).Width, f.Height * (j - 1) + TopMargin)
                         End If
                     End If
-                    If bNeedPrint Then
+                    If bBlankLine Then
                         ' The blank line left by a paragraph gap takes up a line slot.
                         j += 2
                     Else
@@ -388,11 +388,11 @@ Partial Public Class frmMain
                     ' And binds tighter than Or. In chapter mode a full page does not emit, so
                     ' each image ends only at a chapter marker, a forced break or the end of the
                     ' text.
-                    If j > PageHeight And Not _chapterMode Or l > Len(AppStrings.SavedDocumentText) Or bFireBreak Then  'print bitmap
+                    If j > LinesPerPage And Not _chapterMode Or l > Len(AppStrings.SavedDocumentText) Or bPageBreak Then  'print bitmap
 
-                        ' iChapterIndex counts emitted images, the cover included. It numbers the
+                        ' iPageNumber counts emitted images, the cover included. It numbers the
                         ' files and the stamp in the corner.
-                        iChapterIndex += 1
+                        iPageNumber += 1
 
                         If bShowCover Then
                             bShowCover = False
@@ -409,9 +409,9 @@ Partial Public Class frmMain
                                 ' The cover is shrunk to fit the page with its aspect ratio kept,
                                 ' but never enlarged. For example, 1200x1600 on 600x800 becomes
                                 ' 600x800 at (0,0). A 1000x500 cover becomes 600x300 at (0,250).
-                                If height > PageHeightConst Then
-                                    width = PageHeightConst / height * width
-                                    height = PageHeightConst
+                                If height > PageHeight Then
+                                    width = PageHeight / height * width
+                                    height = PageHeight
                                 End If
 
                                 If width > PageWidth Then
@@ -419,7 +419,7 @@ Partial Public Class frmMain
                                     width = PageWidth
                                 End If
 
-                                G2.DrawImage(CoverImage, CInt((PageWidth - width) / 2), CInt((PageHeightConst - height) / 2), width, height)
+                                G2.DrawImage(CoverImage, CInt((PageWidth - width) / 2), CInt((PageHeight - height) / 2), width, height)
                                 CoverImage.Dispose()
                             End If
                         End If
@@ -427,7 +427,7 @@ Partial Public Class frmMain
                             ' The number is drawn at 7 points but measured at 8, which leaves a
                             ' small gap on the right.
                             Using numberFont As New Font(StringDecryptor.GetString(-1194927097), 7, fs), measureFont As New Font(StringDecryptor.GetString(-1194927097), 8, fs)
-                                G2.DrawString(iChapterIndex.ToString, numberFont, FontBrush, PageWidth - TextRenderer.MeasureText(iChapterIndex.ToString, measureFont).Width, 1)
+                                G2.DrawString(iPageNumber.ToString, numberFont, FontBrush, PageWidth - TextRenderer.MeasureText(iPageNumber.ToString, measureFont).Width, 1)
                             End Using
                         End If
 
@@ -505,11 +505,11 @@ Partial Public Class frmMain
                         End If
                         Try
                             'IF THERE IS A TEMP FILE LEFT OVER, DELETE IT
-                            Dim files As Integer = FileLen(Path.GetTempPath() & StringDecryptor.GetString(-1194932096))
+                            Dim fileSize As Integer = FileLen(Path.GetTempPath() & StringDecryptor.GetString(-1194932096))
                             File.Delete(Path.GetTempPath() & StringDecryptor.GetString(-1194932096))
                             ' The size is shown in whole KB using banker's rounding. For example,
                             ' 51712 bytes is 50.5 KB, which rounds to 50.
-                            Label13.Text = Math.Round(files / 1024) & StringDecryptor.GetString(-1194931734)
+                            Label13.Text = Math.Round(fileSize / 1024) & StringDecryptor.GetString(-1194931734)
                         Catch ex As Exception
 
                         End Try
@@ -538,14 +538,14 @@ Partial Public Class frmMain
                         End If
 
                         If Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
-                            ' totalGeneratedPics counts images in the current group folder. When
-                            ' it passes N, a new folder is named from iChapterIndex to
-                            ' iChapterIndex + N - 1. With N = 50, page 51 opens a folder numbered
+                            ' picsInFolder counts images in the current group folder. When
+                            ' it passes N, a new folder is named from iPageNumber to
+                            ' iPageNumber + N - 1. With N = 50, page 51 opens a folder numbered
                             ' 51 to 100.
-                            totalGeneratedPics += 1
-                            If totalGeneratedPics > ComboBox3.SelectedItem Then
-                                totalGeneratedPics = 1
-                                Subfolder = Format(iChapterIndex, StringDecryptor.GetString(-1194932047)) & StringDecryptor.GetString(-1194931760) & Format(ComboBox3.SelectedItem + iChapterIndex - 1, StringDecryptor.GetString(-1194932047))
+                            picsInFolder += 1
+                            If picsInFolder > ComboBox3.SelectedItem Then
+                                picsInFolder = 1
+                                Subfolder = Format(iPageNumber, StringDecryptor.GetString(-1194932047)) & StringDecryptor.GetString(-1194931760) & Format(ComboBox3.SelectedItem + iPageNumber - 1, StringDecryptor.GetString(-1194932047))
 
                                 If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) Then
                                     If Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder) Then
@@ -566,13 +566,13 @@ Partial Public Class frmMain
 
                         End If
 
-                        If _chapterMode And Not (iChapterIndex = 1 And BookCover <> String.Empty) Then
+                        If _chapterMode And Not (iPageNumber = 1 And BookCover <> String.Empty) Then
                             ' In chapter mode the file is named after the chapter, the cover as
                             ' in the other mode. Two chapters with the same name give the same
                             ' OutputName.
                             PageName = sChapterName
                         Else
-                            PageName = BookName & StringDecryptor.GetString(-1194927944) & Format(iChapterIndex, StringDecryptor.GetString(-1194932047))
+                            PageName = BookName & StringDecryptor.GetString(-1194927944) & Format(iPageNumber, StringDecryptor.GetString(-1194932047))
                         End If
 
                         If ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
@@ -638,7 +638,7 @@ Partial Public Class frmMain
                         ' drawing size is made. G2 is rebound to it, since the old Graphics draws
                         ' on the old bitmap.
                         If CheckBox3.Checked Or CheckBox2.Checked Then
-                            ThisPage = New Bitmap(PageWidth, PageHeightConst, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+                            ThisPage = New Bitmap(PageWidth, PageHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                             G2.Dispose()
                             G2 = Graphics.FromImage(ThisPage)
                             If CheckBox1.Checked Then
@@ -651,14 +651,14 @@ Partial Public Class frmMain
                         j = 1
                         G2.Clear(ImageColor)
                         If File.Exists(TextBox3.Text) Then
-                            Dim backing_Image As New Bitmap(TextBox3.Text)
-                            G2.DrawImage(backing_Image, 0, 0, backing_Image.Width, backing_Image.Height)
-                            backing_Image.Dispose()
+                            Dim BackImage As New Bitmap(TextBox3.Text)
+                            G2.DrawImage(BackImage, 0, 0, BackImage.Width, BackImage.Height)
+                            BackImage.Dispose()
                         End If
-                        ' bIsPrint marks that a page was just emitted. A chapter marker right
+                        ' bPagePrinted marks that a page was just emitted. A chapter marker right
                         ' after it then reads the name instead of emitting an empty page.
-                        bIsPrint = True
-                        bFireBreak = False
+                        bPagePrinted = True
+                        bPageBreak = False
                     End If
                     ' Every line break starts a new TextLine, whether or not a page was emitted.
                     TextLine = String.Empty
@@ -670,24 +670,24 @@ Partial Public Class frmMain
             ' 120 pages, the folder for 101 to 150 becomes 101 to 120. Mid keeps everything up to
             ' and including the separator.
             If Not ComboBox3.SelectedItem = AppStrings.AllInOneFolderText Then
-                Dim OutputNam As String = Subfolder
-                i = InStr(1, OutputNam, StringDecryptor.GetString(-1194931760))
+                Dim LastFolderName As String = Subfolder
+                i = InStr(1, LastFolderName, StringDecryptor.GetString(-1194931760))
                 If i > 0 Then
-                    OutputNam = Mid(OutputNam, 1, i) & Format(iChapterIndex, StringDecryptor.GetString(-1194932047))
-                    If OutputNam <> Subfolder AndAlso Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam) Then
+                    LastFolderName = Mid(LastFolderName, 1, i) & Format(iPageNumber, StringDecryptor.GetString(-1194932047))
+                    If LastFolderName <> Subfolder AndAlso Not IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & LastFolderName) Then
                         If ComboBox1.SelectedItem = StringDecryptor.GetString(-1194927030) Then
-                            If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam) Then
+                            If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & LastFolderName) Then
                                 ' Any folder that already has the target name is deleted with its
                                 ' contents before the move.
-                                IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam, True)
+                                IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & LastFolderName, True)
                             End If
-                            IO.Directory.Move(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & OutputNam)
-                            If Preview = False Then _groupFolders(_lastGroupFolder) = BookName & StringDecryptor.GetString(-1194927944) & OutputNam
+                            IO.Directory.Move(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & Subfolder, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194927944) & LastFolderName)
+                            If Preview = False Then _groupFolders(_lastGroupFolder) = BookName & StringDecryptor.GetString(-1194927944) & LastFolderName
                         Else
-                            If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam) Then
-                                IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam, True)
+                            If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & LastFolderName) Then
+                                IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & LastFolderName, True)
                             End If
-                            IO.Directory.Move(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & Subfolder, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & OutputNam)
+                            IO.Directory.Move(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & Subfolder, Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & StringDecryptor.GetString(-1194930728) & BookName & StringDecryptor.GetString(-1194930728) & LastFolderName)
                         End If
                     End If
                 End If

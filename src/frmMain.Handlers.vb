@@ -154,10 +154,10 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         Label13.Text = String.Empty
 
         Dim counter As Integer
-        Dim intMajor As String
-        intMajor = Mid(My.Application.Info.Version.ToString, 1, My.Application.Info.Version.ToString.Length - 2)
-        Me.Text = Me.Text & "	" & intMajor
-        'intMajor = String suffix for Application Version
+        Dim version As String
+        version = Mid(My.Application.Info.Version.ToString, 1, My.Application.Info.Version.ToString.Length - 2)
+        Me.Text = Me.Text & "	" & version
+        'version = String suffix for Application Version
         Dim strCulture As String = System.Globalization.CultureInfo.CurrentCulture.Name
         ' The German texts must be set before the pages-per-folder and encoding lists below are
         ' filled, because those lists add these values.
@@ -205,7 +205,7 @@ ByVal e As System.EventArgs) Handles MyBase.Load
             End If
         End If
 
-        Dim uppercase As Integer
+        Dim listIndex As Integer
 
         'Seiten pro Ordner
         ComboBox3.Items.Add("50")
@@ -230,12 +230,12 @@ ByVal e As System.EventArgs) Handles MyBase.Load
         ' list.
         For counter = 0 To BookDataStore.BookData.Tables("font").Rows.Count - 1
             exists = False
-            For uppercase = 0 To ComboBox6.Items.Count - 1
-                If BookDataStore.BookData.Tables("font").Rows(counter).Item("name") = ComboBox6.Items.Item(uppercase) Then
+            For listIndex = 0 To ComboBox6.Items.Count - 1
+                If BookDataStore.BookData.Tables("font").Rows(counter).Item("name") = ComboBox6.Items.Item(listIndex) Then
                     exists = True
                     Exit For
                 End If
-            Next uppercase
+            Next listIndex
             If Not exists Then
                 ComboBox6.Items.Add(BookDataStore.BookData.Tables("font").Rows(counter).Item("name"))
             End If
@@ -505,29 +505,29 @@ ByVal e As System.EventArgs) Handles MyBase.Load
 
     Private Sub OnOpenOutputFolderClick(ByVal sender As System.Object, _
                           ByVal e As EventArgs) Handles Button3.Click
-        Dim C_DesktopFolder As String
+        Dim BookFolder As String
         Dim startsat As Integer
 
         ' Takes the file name without its folder and extension, e.g. "C:\Docs\book.doc" gives
         ' "book". A name without a dot is kept whole.
         startsat = InStrRev(_sourcePath, "\", -1, CompareMethod.Binary)
         If startsat > 0 Then
-            C_DesktopFolder = Mid$(_sourcePath, startsat + 1) 'enthaelt den dateinamen
+            BookFolder = Mid$(_sourcePath, startsat + 1) 'enthaelt den dateinamen
         Else
-            C_DesktopFolder = _sourcePath
+            BookFolder = _sourcePath
         End If
 
-        startsat = InStrRev(C_DesktopFolder, ".", -1, CompareMethod.Binary)
+        startsat = InStrRev(BookFolder, ".", -1, CompareMethod.Binary)
         If startsat > 0 Then
-            C_DesktopFolder = Mid$(C_DesktopFolder, 1, startsat - 1) 'enthaelt den dateinamen
+            BookFolder = Mid$(BookFolder, 1, startsat - 1) 'enthaelt den dateinamen
         End If
 
         ' Opens the desktop folder with that name, and does nothing if the folder does not exist.
-        If Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & C_DesktopFolder) = False Then
+        If Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & BookFolder) = False Then
             Exit Sub
         End If
 
-        RunProgram(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & C_DesktopFolder)
+        RunProgram(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) + "\" & BookFolder)
     End Sub
 
 End Class
