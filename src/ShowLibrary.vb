@@ -5,7 +5,7 @@
 Public Class ShowLibrary
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents libPath As System.Windows.Forms.TextBox
+    Friend WithEvents DocumentTextBox As System.Windows.Forms.TextBox
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
 
@@ -14,20 +14,20 @@ Public Class ShowLibrary
     End Sub
 
     Private Sub InitializeComponent()
-        Me.libPath = New System.Windows.Forms.TextBox
+        Me.DocumentTextBox = New System.Windows.Forms.TextBox
         Me.OK_Button = New System.Windows.Forms.Button
         Me.Cancel_Button = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'libPath
+        'DocumentTextBox
         '
-        Me.libPath.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, AnchorStyles)
-        Me.libPath.Location = New System.Drawing.Point(12, 12)
-        Me.libPath.Multiline = True
-        Me.libPath.Name = "libPath"
-        Me.libPath.ScrollBars = System.Windows.Forms.ScrollBars.Both
-        Me.libPath.Size = New System.Drawing.Size(560, 380)
-        Me.libPath.TabIndex = 0
+        Me.DocumentTextBox.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, AnchorStyles)
+        Me.DocumentTextBox.Location = New System.Drawing.Point(12, 12)
+        Me.DocumentTextBox.Multiline = True
+        Me.DocumentTextBox.Name = "DocumentTextBox"
+        Me.DocumentTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Both
+        Me.DocumentTextBox.Size = New System.Drawing.Size(560, 380)
+        Me.DocumentTextBox.TabIndex = 0
         '
         'OK_Button
         '
@@ -52,7 +52,7 @@ Public Class ShowLibrary
         '
         Me.CancelButton = Me.Cancel_Button
         Me.ClientSize = New System.Drawing.Size(584, 442)
-        Me.Controls.Add(Me.libPath)
+        Me.Controls.Add(Me.DocumentTextBox)
         Me.Controls.Add(Me.OK_Button)
         Me.Controls.Add(Me.Cancel_Button)
         Me.Name = "ShowLibrary"
@@ -64,7 +64,7 @@ Public Class ShowLibrary
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        AppStrings.SavedDocumentText = libPath.Text
+        AppStrings.SavedDocumentText = DocumentTextBox.Text
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 

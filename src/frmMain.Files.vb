@@ -207,15 +207,14 @@ Partial Public Class frmMain
         Dim newBytes() As Byte = New Byte() {}
         Dim binReader As System.IO.BinaryReader
         Dim binWrite As System.IO.BinaryWriter
-        Dim bytes As Integer
+        Dim fileLength As Integer
 
         ' Read the file into a byte array
         Dim stream As New FileStream(Filename, FileMode.Open)
         binReader = New System.IO.BinaryReader(stream)
         binReader.BaseStream.Seek(0, SeekOrigin.Begin)
-        Dim fi = New FileInfo(Filename)
-        bytes = fi.Length
-        ReDim newBytes(bytes - 1)
+        fileLength = New FileInfo(Filename).Length
+        ReDim newBytes(fileLength - 1)
         binReader.Read(newBytes, 0, newBytes.Length)
         binReader.Close()
         stream.Close()
@@ -316,18 +315,18 @@ Partial Public Class frmMain
 
     Private Function ChooseFontStyle(ByVal fontName As String) As FontStyle
         ' The FontFamily constructor throws ArgumentException for a font that is not installed.
-        Dim font As New FontFamily(fontName)
+        Dim family As New FontFamily(fontName)
         ' Styles are tried in a fixed order, Regular first. If none is available, Regular is still
         ' returned.
-        If font.IsStyleAvailable(FontStyle.Regular) Then
+        If family.IsStyleAvailable(FontStyle.Regular) Then
             Return FontStyle.Regular
-        ElseIf font.IsStyleAvailable(FontStyle.Bold) Then
+        ElseIf family.IsStyleAvailable(FontStyle.Bold) Then
             Return FontStyle.Bold
-        ElseIf font.IsStyleAvailable(FontStyle.Italic) Then
+        ElseIf family.IsStyleAvailable(FontStyle.Italic) Then
             Return FontStyle.Italic
-        ElseIf font.IsStyleAvailable(FontStyle.Underline) Then
+        ElseIf family.IsStyleAvailable(FontStyle.Underline) Then
             Return FontStyle.Underline
-        ElseIf font.IsStyleAvailable(FontStyle.Strikeout) Then
+        ElseIf family.IsStyleAvailable(FontStyle.Strikeout) Then
             Return FontStyle.Strikeout
         Else
             Return FontStyle.Regular

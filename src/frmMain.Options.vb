@@ -75,7 +75,7 @@ Partial Public Class frmMain
     Private Sub OnEditTextClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' The dialog opens with the last saved text, and the pages are redrawn after it closes,
         ' whatever the result.
-        ShowLibrary.libPath.Text = AppStrings.SavedDocumentText
+        ShowLibrary.DocumentTextBox.Text = AppStrings.SavedDocumentText
         ShowLibrary.ShowDialog()
         GenerateEbook(True)
     End Sub

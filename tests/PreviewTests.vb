@@ -147,8 +147,8 @@ Public Class PreviewTests
         Dim shown As String = Nothing
         ClickAnswering(_form.Button7, Sub(dialog)
                                           Dim edit As ShowLibrary = DirectCast(dialog, ShowLibrary)
-                                          shown = edit.libPath.Text
-                                          edit.libPath.Text = "Cancelled"
+                                          shown = edit.DocumentTextBox.Text
+                                          edit.DocumentTextBox.Text = "Cancelled"
                                           edit.Cancel_Button.PerformClick()
                                       End Sub)
         Assert.Equal(Story, shown)
@@ -156,7 +156,7 @@ Public Class PreviewTests
         Assert.True(SameImage(before, Preview(_form)))
 
         ClickAnswering(_form.Button7, Sub(dialog)
-                                          DirectCast(dialog, ShowLibrary).libPath.Text = "Edited"
+                                          DirectCast(dialog, ShowLibrary).DocumentTextBox.Text = "Edited"
                                           DirectCast(dialog, ShowLibrary).OK_Button.PerformClick()
                                       End Sub)
         Assert.Equal("Edited", AppStrings.SavedDocumentText)
