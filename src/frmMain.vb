@@ -10,21 +10,21 @@ Partial Public Class frmMain
 
 #Region " Declares "
     ''' <summary>
-    ''' Auto picks the ANSI or Unicode entry point at run time. Because p2 is ByRef, the function
-    ''' receives a pointer to one 32-bit value, so this declaration only suits actions whose buffer
-    ''' is a single UInt32. A False result means the call failed; a Declare statement records the
-    ''' last error, so Marshal.GetLastWin32Error can read it.
+    ''' Auto picks the ANSI or Unicode entry point at run time. Because pvParam is ByRef, the
+    ''' function receives a pointer to one 32-bit value, so this declaration only suits actions
+    ''' whose buffer is a single UInt32. A False result means the call failed; a Declare statement
+    ''' records the last error, so Marshal.GetLastWin32Error can read it.
     ''' </summary>
     Private Declare Auto Function SystemParametersInfo Lib "user32" ( _
-        ByVal p0 As UInt32, _
-        ByVal p1 As UInt32, _
-        ByRef p2 As UInt32, _
-        ByVal p3 As UInt32) As Boolean
+        ByVal uiAction As UInt32, _
+        ByVal uiParam As UInt32, _
+        ByRef pvParam As UInt32, _
+        ByVal fWinIni As UInt32) As Boolean
 
 #End Region
 
 
-#Region " Synchronize Screen And Preview "
+#Region " Fields "
     ''' <summary>
     ''' These fields start as Nothing, 0 or False until code sets them. _groupFolders stays Nothing,
     ''' not an empty array, so check it before indexing or reading Length.
