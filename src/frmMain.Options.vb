@@ -29,7 +29,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' Word is quit here too, so a failed call leaves no Word running.
             If AppObject IsNot Nothing Then AppObject.Quit(SaveChanges:=False)
-            Return [String].Empty
+            Return String.Empty
         End Try
         GC.Collect()
         ' The temp file is read and then deleted, so a later call cannot pick up a stale export.
@@ -37,7 +37,7 @@ Partial Public Class frmMain
             ExtractDOC = ReadTextFile(System.IO.Path.GetTempPath() & "temp_ebooks.txt")
             File.Delete(System.IO.Path.GetTempPath() & "temp_ebooks.txt")
         Else
-            Return [String].Empty
+            Return String.Empty
         End If
     End Function
 
@@ -49,7 +49,7 @@ Partial Public Class frmMain
         If _loadingTemplate Then
             Return
         End If
-        AppStrings.SavedDocumentText = [String].Empty
+        AppStrings.SavedDocumentText = String.Empty
         GenerateEbook(True)
     End Sub
 
