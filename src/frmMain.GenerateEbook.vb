@@ -47,8 +47,9 @@ Partial Public Class frmMain
         Extension = String.Empty
         bPageBreak = False
 
-        ' This returns before the cursor or any control is changed, so nothing needs restoring.
+        ' These return before the cursor or any control is changed, so nothing needs restoring.
         If Not IO.File.Exists(_sourcePath) Then Exit Sub
+        If Val(TextBox1.Text) < 1 Or Val(TextBox2.Text) < 1 Then Exit Sub
 
         Dim SourceUPPER As String
         Dim OutputName As String
@@ -140,11 +141,11 @@ Partial Public Class frmMain
         ' With TextBox1 = 600 and TextBox2 = 800, an unrotated page is drawn 800x600. A rotated
         ' page is drawn 600x800 and then turned to 800x600.
         If CheckBox3.Checked Or CheckBox2.Checked Then
-            PageWidth = CInt(TextBox1.Text)
-            PageHeight = CInt(TextBox2.Text)
+            PageWidth = Val(TextBox1.Text)
+            PageHeight = Val(TextBox2.Text)
         Else
-            PageWidth = CInt(TextBox2.Text)
-            PageHeight = CInt(TextBox1.Text)
+            PageWidth = Val(TextBox2.Text)
+            PageHeight = Val(TextBox1.Text)
         End If
 
         ' CheckBox5 swaps the background and text colours.
@@ -163,8 +164,7 @@ Partial Public Class frmMain
         ElseIf ComboBox2.SelectedItem = StringDecryptor.GetString(-1194927137) Then
             ImageFormat = ImageFormat.Png
         End If
-        ' Val gives 0 for non-numeric text, so a bad margin becomes 0 instead of raising. CInt on
-        ' the size boxes above does raise.
+        ' Val gives 0 for non-numeric text, so a bad margin becomes 0 instead of raising.
         TopMargin = Val(TextBox6.Text)
         LeftMargin = Val(TextBox7.Text)
         RightMargin = Val(TextBox4.Text)

@@ -89,6 +89,11 @@ Public Class PreviewTests
         _form.TextBox1.Text = "200"
         Assert.Equal(New Size(150, 200), Preview(_form).Size)
 
+        Raise(_form.TextBox2, "OnKeyPress", New KeyPressEventArgs("0"c))
+        _form.TextBox2.Text = ""
+        _form.TextBox2.Text = "160x"
+        Assert.Equal(New Size(160, 200), Preview(_form).Size)
+
         Dim before As Bitmap = Preview(_form)
         _form.TextBox6.Text = "30px"
         Raise(_form.TextBox6, "OnLeave", EventArgs.Empty)
